@@ -65,6 +65,13 @@ Module CommonFunctions
         wait
     End Enum
 
+    Public Const C_StatusOffline As Integer = onLineStatus.offLine
+    Public Const C_StatusConnecting As Integer = onLineStatus.inProgress
+    Public Const C_StatusOnline As Integer = onLineStatus.onLine
+    Public Const C_StatusCollecting As Integer = onLineStatus.onLineLogging
+    Public Const C_StatusHold As Integer = onLineStatus.onHold
+    Public Const C_StatusWait As Integer = onLineStatus.wait
+
     Public Enum runningStatus
         DoNothing      'Tutto fermo
         Sweeping       'Programma SWM 11 in corso

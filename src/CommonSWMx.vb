@@ -34,6 +34,44 @@ Module CommonSWMx
 		SWM6 = 7
 	End Enum
 	
+	''' <summary>
+	''' The unit type whose bridge type is read with :47 and chosen in Setup.
+	''' </summary>
+	Public Const T_TYPE_AM As Integer = SWM_Type.SWM3_LOG
+
+	''' <summary>
+	''' The unitType values as frmCommand names them.
+	''' </summary>
+	Public Enum UnitTypeDef As Integer
+		flexCabCOM
+		flexCabV2
+		USB_SWM6_2MB
+		USB_SWMD_512KB
+		GoLiath
+		SWM6LC
+		USB_SWM6_512KB
+		I216_USB
+	End Enum
+
+	Public Const C_AlarmOFF As Integer = 0
+	Public Const chA_idx As Integer = 0
+	Public Const chB_idx As Integer = 1
+
+	''' <summary>
+	''' The meter panel of a channel, in the style of its meterType, as ComboMeter lists them.
+	''' </summary>
+	Public Function newMeterPanel(ByVal channel As Integer) As panelBaseClass
+		Dim meterType As Integer = dataRead.channelConfig(channel).meterType
+		Select Case meterType
+			Case 2, 3, 6
+				Return New Panel1Meter(meterType, channel)
+			Case 4
+				Return New PanelDigital(channel)
+			Case Else
+				Return New Panel2Meter(meterType, channel)
+		End Select
+	End Function
+
 	'******************************************************************************
 	'COMANDO MAIN
 	'******************************************************************************

@@ -25,11 +25,11 @@ Module CustomFont
         Try
             _pfc = New PrivateFontCollection()
             ' Get memory for font and copy from Resources to that point
-            Dim FontMemPointer As IntPtr = System.Runtime.InteropServices.Marshal.AllocCoTaskMem(My.Resources.k9yy_c2.Length)
-            System.Runtime.InteropServices.Marshal.Copy(My.Resources.k9yy_c2, 0, FontMemPointer, My.Resources.k9yy_c2.Length)
+            Dim FontMemPointer As IntPtr = System.Runtime.InteropServices.Marshal.AllocCoTaskMem(My.Resources.sellenia_c2.Length)
+            System.Runtime.InteropServices.Marshal.Copy(My.Resources.sellenia_c2, 0, FontMemPointer, My.Resources.sellenia_c2.Length)
 
             ' Configure font render pointer with our loaded font
-            _pfc.AddMemoryFont(FontMemPointer, My.Resources.k9yy_c2.Length)
+            _pfc.AddMemoryFont(FontMemPointer, My.Resources.sellenia_c2.Length)
 
             ' Done with the font so free it
             System.Runtime.InteropServices.Marshal.FreeCoTaskMem(FontMemPointer)

@@ -38,6 +38,10 @@ Public Class PwrBar
     Private barBrush As SolidBrush
     Private barColor As Color
 
+    Public Sub New(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer)
+        usableRect = New Rectangle(x, y, width, height)
+        barBrush = New SolidBrush(Color.Black)
+    End Sub
 
     ' Disegna il grafico a barre
     Public Sub drawBar(ByVal g As Graphics, ByVal pwr As Integer, ByVal pwrMax As Integer)

@@ -196,10 +196,10 @@ Public Class SerialHID
                         ' A failed send clears myDeviceDetected, so the next DBT_DEVNODES_CHANGED
                         ' runs a new search.
                         CloseCommunications()
-                        Log.logMsg(LogMsgType.Error, "HID: SWM unit failed to send command.")
+                        Log.logMsg(MessageType.Error, "HID: SWM unit failed to send command.")
                     End If
                 Else
-                    Log.logMsg(LogMsgType.Error, "HID: doesn't have an Output report.")
+                    Log.logMsg(MessageType.Error, "HID: doesn't have an Output report.")
                 End If
             End If
         Catch ex As Exception
@@ -279,7 +279,7 @@ Public Class SerialHID
                     End If
 
                     If Not success Then
-                        Log.logMsg(LogMsgType.Error, "HID: failed to read.")
+                        Log.logMsg(MessageType.Error, "HID: failed to read.")
                     End If
                 End If
             End If
@@ -349,7 +349,7 @@ Public Class SerialHID
 
         ' Clearing this lets OnDeviceChange search again on the next device node change.
         myDeviceDetected = False
-        Log.logMsg(LogMsgType.Error, "HID: communications closed.")
+        Log.logMsg(MessageType.Error, "HID: communications closed.")
 
     End Sub
 
@@ -366,19 +366,19 @@ Public Class SerialHID
                 ' See if the device is our SWMx unit.
                 If (MyDeviceManagement.DeviceNameMatch(m, myDevicePathName)) Then
                     ' The device is present.
-                    Log.logMsg(LogMsgType.Normal, "HID: SWM unit board detected.")
+                    Log.logMsg(MessageType.Normal, "HID: SWM unit board detected.")
                 End If
             ElseIf (m.WParam.ToInt32 = &H8004) Then
                 ' DBT_DEVICEREMOVECOMPLETE
                 If (MyDeviceManagement.DeviceNameMatch(m, myDevicePathName)) Then
                     ' The device is MyUsbDevice.
-                    Log.logMsg(LogMsgType.Normal, "HID: SWM unit board removed.")
+                    Log.logMsg(MessageType.Normal, "HID: SWM unit board removed.")
                     myDeviceDetected = False
                 End If
             ElseIf m.WParam.ToInt32 = 7 And Not myDeviceDetected Then
                 ' DBT_DEVNODES_CHANGED: notification of a USB device is attached or removed
                 ' triggered when you raise you hand when not using the uC.
-                Log.logMsg(LogMsgType.Normal, "HID: SWM unit board searching...")
+                Log.logMsg(MessageType.Normal, "HID: SWM unit board searching...")
                 ' Searches only while no unit is detected, so an open connection is not reopened
                 ' on every node change.
                 FindTheHid()
@@ -483,7 +483,7 @@ Public Class SerialHID
                                 myDevicePathName = myDevices(detailIndex)
                                 ' The ids in this message are literals, not read from
                                 ' DeviceAttributes; change them together with the test above.
-                                Log.logMsg(LogMsgType.Normal, _
+                                Log.logMsg(MessageType.Normal, _
                                            "HID: SWM unit board detected " & _
                                            "VID[" & Hex(&H4D8).PadLeft(4, "0"c) & "] " & _
                                            "PID[" & Hex(&HFE01).PadLeft(4, "0"c) & "]" & _
@@ -498,7 +498,7 @@ Public Class SerialHID
                         Else
 
                             ' There was a problem in retrieving the information.
-                            Log.logMsg(LogMsgType.Error, "HID: Error in filling HIDD_ATTRIBUTES structure.")
+                            Log.logMsg(MessageType.Error, "HID: Error in filling HIDD_ATTRIBUTES structure.")
                             myDeviceDetected = False
                             hidHandle.Close()
                         End If
@@ -511,7 +511,7 @@ Public Class SerialHID
                     ' "NOT FOUND" is logged only when FindDeviceFromGuid reports no devices at
                     ' all.
                     If detailIndex > 127 Then
-                        Log.logMsg(LogMsgType.Warning, "HID: memberIndex overfolw.")
+                        Log.logMsg(MessageType.Warning, "HID: memberIndex overfolw.")
                         Return False
                     End If
 
@@ -564,8 +564,8 @@ Public Class SerialHID
                     ' Windows restricts applications from taking control of a mouse or keyboard.
 
                     exclusiveAccess = True
-                    Log.logMsg(LogMsgType.Normal, "HID: The device is a system [" & hidUsage & "].")
-                    Log.logMsg(LogMsgType.Normal, "HID: Applications can access Feature reports only.")
+                    Log.logMsg(MessageType.Normal, "HID: The device is a system [" & hidUsage & "].")
+                    Log.logMsg(MessageType.Normal, "HID: Applications can access Feature reports only.")
                 Else
                     '-This part is for other types of non-system HIDs (PointerInput, Input, and Output reports).
                     '-create a FileStream object to read/write from the device.
@@ -586,7 +586,7 @@ Public Class SerialHID
 
                 End If
             Else
-                Log.logMsg(LogMsgType.Warning, "HID: SWM unit board NOT FOUND.")
+                Log.logMsg(MessageType.Warning, "HID: SWM unit board NOT FOUND.")
             End If
         Catch ex As Exception
             ' Cleared so a later node change triggers another search.
@@ -674,7 +674,7 @@ Public Class SerialHID
                     ' INPUT
                     comBuffer = ReadInputReports(False)
                     If Not success Then
-                        Log.logMsg(LogMsgType.Error, "HID: collect data ERROR device not connected.")
+                        Log.logMsg(MessageType.Error, "HID: collect data ERROR device not connected.")
                         ' Same as above: polling stays halted until resumeRX.
                         Exit Sub
                     Else
@@ -690,11 +690,11 @@ Public Class SerialHID
                                 ' Because bytesNr is always odd, the largest accepted value is 63
                                 ' (count 31). Longer frames are logged with their first 64 bytes
                                 ' and dropped.
-                                Log.logMsg(LogMsgType.Error, "HID: collect data, bytesNr [" & bytesNr.ToString & "] > 64.")
+                                Log.logMsg(MessageType.Error, "HID: collect data, bytesNr [" & bytesNr.ToString & "] > 64.")
                                 ' 66 slots, of which only the first 64 are filled.
                                 ReDim Preserve comBufferRx(0 To 65)
                                 Array.Copy(comBuffer, 1, comBufferRx, 0, 64)
-                                Log.logMsg(LogMsgType.Error, "HID: comBuffer [" & CommonFunctions.ByteArrayToStr(comBufferRx) & "].")
+                                Log.logMsg(MessageType.Error, "HID: comBuffer [" & CommonFunctions.ByteArrayToStr(comBufferRx) & "].")
                                 ' Restarted here because Exit Sub skips the restart at the end.
                                 tmrContinuousDataCollect.Start()
                                 busy = False
@@ -711,12 +711,12 @@ Public Class SerialHID
                                 Array.Copy(comBuffer, 1, comBufferRx, 0, bytesNr + 4)
                                 ProcessingEventHex(Me, comBufferRx)
                             Else
-                                Log.logMsg(LogMsgType.Error, _
+                                Log.logMsg(MessageType.Error, _
                                            "HID: collect data ERROR CR not found bytes received [" & _
                                            bytesNr.ToString & "].")
                             End If
                         Else
-                            Log.logMsg(LogMsgType.Error, _
+                            Log.logMsg(MessageType.Error, _
                                        "HID: collect data ERROR ':' not found bytes received [" & _
                                        bytesNr.ToString & "].")
                         End If
@@ -740,7 +740,7 @@ Public Class SerialHID
     Private Sub OnReadTimeout(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
         '-timeout for read operations to elapse
         tmrReadTimeout.Stop()
-        Log.logMsg(LogMsgType.Error, "HID: timeout.")
+        Log.logMsg(MessageType.Error, "HID: timeout.")
     End Sub
 
 End Class

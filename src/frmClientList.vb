@@ -5,7 +5,7 @@ Public Class frmClientList
             clientIpList.saveIpList()
             '--- v3.0.4 save UDP port
             reg.registryWrite("Net", "UDPport", CInt(txtPortUDP.Text))
-            Log.logMsg(logLevel.info, "NET: UDP port [" & txtPortUDP.Text & "].")
+            Log.logMsg(MessageType.Normal, "NET: UDP port [" & txtPortUDP.Text & "].")
             Me.Cursor = Cursors.WaitCursor
             lblStatus.Text = "Closing, rebuilding list ... , please wait."
             ' Not re-enabled afterwards, since the form is closing.
@@ -47,7 +47,7 @@ Public Class frmClientList
         Try
             Call attachIpList()
         Catch ex As Exception
-            Log.logMsg(logLevel.err, "NET: frmClientList_Load [" & ex.Message & "].")
+            Log.logMsg(MessageType.Error, "NET: frmClientList_Load [" & ex.Message & "].")
         End Try
         '--- v3.0.4 save UDP port 
         txtPortUDP.Text = reg.registryRead("Net", "UDPport", 80).ToString
@@ -105,7 +105,7 @@ Public Class frmClientList
         clientIpList.saveIpList()
         '--- v3.0.4 save UDP port
         reg.registryWrite("Net", "UDPport", CInt(txtPortUDP.Text))
-        Log.logMsg(logLevel.info, "NET: UDP port [" & txtPortUDP.Text & "].")
+        Log.logMsg(MessageType.Normal, "NET: UDP port [" & txtPortUDP.Text & "].")
         lblStatus.Text = ""
     End Sub
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDelete.Click

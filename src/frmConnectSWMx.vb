@@ -513,6 +513,8 @@ Public Class frmConnectSWMx
     Private Sub btnContinue_Click1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnContinue.Click
         'continue, but no USB connection, pass OFF-LINE
         'do not close form, just hide it
+        ' DialogResult ends ShowDialog: Mono leaves the other forms disabled when a modal form is only hidden.
+        Me.DialogResult = DialogResult.OK
         Me.Visible = False
         Log.logMsg(0, "CON: continue OFF LINE")
     End Sub
@@ -521,6 +523,7 @@ Public Class frmConnectSWMx
     Private Sub tmrVisible_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrVisible.Tick
         'hide from while doing its trick
         tmrVisible.Enabled = False
+        Me.DialogResult = DialogResult.OK
         Me.Visible = False
     End Sub
 

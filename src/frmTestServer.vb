@@ -17,7 +17,7 @@ Public Class frmTestServer
     Private Sub frmTestServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If My.Computer.Network.IsAvailable = False Then
             MsgBox("Network connection not found", MsgBoxStyle.Critical, "SWR Meter - Client")
-            logMsg(MSGLOG.ALL, "SWR: Network connection NOT found.")
+            logMsg(MessageType.Normal, "SWR: Network connection NOT found.")
         End If
         initUdpTest()
         ' Index 0 is ChA and 1 is ChB. These arrays must be filled before the first timer tick.
@@ -32,7 +32,7 @@ Public Class frmTestServer
         clientIpList.readIpList()
         clientIpList.refreshIpStatus(udpPort.ToString)
 
-        logMsg(MSGLOG.ALL, "SWR: create sending list.")
+        logMsg(MessageType.Normal, "SWR: create sending list.")
         RemoteEPClients = New List(Of IPEndPoint)
         lbIP.Items.Clear()
         For Each row In clientIpList.IPlist
@@ -41,10 +41,10 @@ Public Class frmTestServer
             If row.Resolved <> "" Then
                 Try
                     RemoteEPClients.Add(New IPEndPoint(IPAddress.Parse(row.Resolved), CInt(row.Port)))
-                    logMsg(MSGLOG.ALL, "SWR: Add to sending list [" & row.Name & "][" & row.Resolved & ":" & row.Port & "].")
+                    logMsg(MessageType.Normal, "SWR: Add to sending list [" & row.Name & "][" & row.Resolved & ":" & row.Port & "].")
                     lbIP.Items.Add(CStr(row.Resolved & ":" & row.Port))
                 Catch ex As Exception
-                    logMsg(MSGLOG.ERR, "SWR: error [" & row.IP & "][" & row.Name & "] [" & ex.Message & "].")
+                    logMsg(MessageType.Error, "SWR: error [" & row.IP & "][" & row.Name & "] [" & ex.Message & "].")
                 End Try
             End If
         Next
