@@ -1,0 +1,198 @@
+Imports System.Diagnostics
+Imports System.IO
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program as its own process would: on one UI thread (My.Forms keeps its default
+''' instances per thread), started from frmMain, with the SWMx unit stand-in as the device.
+''' </summary>
+Public Module Harness
+    Private uiControl As Control
+    Private unit As Process
+    Public unitLog As New List(Of String)
+
+    Public ReadOnly Property devicesFile As String
+        Get
+            Return Path.Combine(Path.GetTempPath(), "SWMx-hid-devices.txt")
+        End Get
+    End Property
+
+    Public Function OnUi(Of T)(ByVal f As Func(Of T)) As T
+        If uiControl Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim ui As New Thread(Sub()
+                                     uiControl = New Control()
+                                     uiControl.CreateControl()
+                                     Dim handle As IntPtr = uiControl.Handle
+                                     ready.Set()
+                                     Application.Run()
+                                 End Sub)
+            ui.SetApartmentState(ApartmentState.STA)
+            ui.IsBackground = True
+            ui.Start()
+            ready.WaitOne()
+        End If
+        Return CType(uiControl.Invoke(f), T)
+    End Function
+
+    ''' <summary>
+    ''' Queues the action on the UI thread and returns at once: for what opens a modal window.
+    ''' </summary>
+    Public Sub OnUiLater(ByVal action As Action)
+        OnUi(Function() uiControl.BeginInvoke(action))
+    End Sub
+
+    Public Sub OnUi(ByVal action As Action)
+        OnUi(Function()
+                 action()
+                 Return True
+             End Function)
+    End Sub
+
+    ''' <summary>
+    ''' A window's control by name, for the ones that the window keeps private.
+    ''' </summary>
+    Public Function Ctl(ByVal form As Form, ByVal name As String) As Control
+        Return form.Controls.Find(name, True)(0)
+    End Function
+
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 8000) As Boolean
+        Dim until As Date = Date.Now.AddMilliseconds(ms)
+        While Date.Now < until
+            If condition() Then Return True
+            Thread.Sleep(50)
+        End While
+        Return condition()
+    End Function
+
+    ''' <summary>
+    ''' Starts the unit stand-in with fresh memory; args are its unit ID, firmware and TFT mode.
+    ''' </summary>
+    Public Sub StartUnit(ByVal ParamArray args() As String)
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not Directory.Exists(Path.Combine(root, "stubs"))
+            root = Path.GetDirectoryName(root.TrimEnd("/"c))
+        End While
+        File.Delete(Path.Combine(Path.GetTempPath(), "SWMx-unit-state.txt"))
+        File.Delete(devicesFile)
+        SyncLock unitLog
+            unitLog.Clear()
+        End SyncLock
+
+        Dim info As New ProcessStartInfo("mono", """" & Path.Combine(root, "stubs/SWMxUnit/bin/Debug/net48/SWMxUnit.exe") & """ " & String.Join(" ", args))
+        info.UseShellExecute = False
+        info.RedirectStandardInput = True
+        info.RedirectStandardOutput = True
+        unit = Process.Start(info)
+        AddHandler unit.OutputDataReceived, Sub(sender, e)
+                                                If e.Data Is Nothing Then Exit Sub
+                                                SyncLock unitLog
+                                                    unitLog.Add(e.Data)
+                                                End SyncLock
+                                            End Sub
+        unit.BeginOutputReadLine()
+        Assert.True(WaitFor(Function() File.Exists(devicesFile)), "the unit stand-in did not start")
+    End Sub
+
+    ''' <summary>
+    ''' A reading for the unit, such as "A 100 4", or "quit".
+    ''' </summary>
+    Public Sub Typed(ByVal line As String)
+        unit.StandardInput.WriteLine(line)
+        unit.StandardInput.Flush()
+    End Sub
+
+    Public Sub StopUnit()
+        If unit Is Nothing Then Exit Sub
+        If Not unit.HasExited Then
+            Typed("quit")
+            If Not unit.WaitForExit(5000) Then unit.Kill()
+        End If
+        unit = Nothing
+        File.Delete(devicesFile)
+    End Sub
+
+    ''' <summary>
+    ''' True once the unit has logged the command (the text before " -> ").
+    ''' </summary>
+    Public Function UnitGot(ByVal command As String) As Boolean
+        Return WaitFor(Function()
+                           SyncLock unitLog
+                               Return unitLog.Any(Function(l) l.StartsWith(command & " ->"))
+                           End SyncLock
+                       End Function, 3000)
+    End Function
+
+    ''' <summary>
+    ''' Starts the program from frmMain with the settings as given (none: the defaults).
+    ''' </summary>
+    Public Sub StartProgram()
+        OnUi(Sub() My.Forms.frmMain.Show())
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program without waiting for the connection dialog, which stays open when no
+    ''' unit is found.
+    ''' </summary>
+    Public Sub StartProgramLater()
+        OnUiLater(Sub() My.Forms.frmMain.Show())
+    End Sub
+
+    ''' <summary>
+    ''' Closes the program as its Exit does, then drops every window, so the next start is fresh.
+    ''' </summary>
+    Public Sub StopProgram()
+        ' Streaming stops first: a frame for a closed main window would end in an error message.
+        OnUi(Sub()
+                 Dim forms As Object = My.Forms
+                 If My.Forms.m_frmMain IsNot Nothing Then
+                     My.Forms.frmConnectSWMx.stopContinuosRxData()
+                     My.Forms.frmMain.Close()
+                 End If
+                 For Each field As FieldInfo In forms.GetType().GetFields()
+                     Dim form As Form = TryCast(field.GetValue(forms), Form)
+                     If form IsNot Nothing Then
+                         stopTimers(form)
+                         form.Dispose()
+                     End If
+                     field.SetValue(forms, Nothing)
+                 Next
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' The meter panels keep redraw timers of their own, which a disposed panel must not get.
+    ''' </summary>
+    Private Sub stopTimers(ByVal control As Control)
+        For Each field As FieldInfo In control.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+            Dim timer As Windows.Forms.Timer = TryCast(field.GetValue(control), Windows.Forms.Timer)
+            If timer IsNot Nothing Then timer.Dispose()
+        Next
+        For Each child As Control In control.Controls
+            stopTimers(child)
+        Next
+    End Sub
+
+    Public Sub ClearSettings()
+        reg.registryKeyValue = "Software\BrareVik\SWM\"
+        reg.registryDelete(Nothing, Nothing)
+    End Sub
+End Module
+
+''' <summary>
+''' Each test starts from default settings and ends with the program and the unit stopped.
+''' </summary>
+Public MustInherit Class ProgramTest
+    Implements IDisposable
+
+    Public Sub New()
+        ClearSettings()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        StopProgram()
+        StopUnit()
+    End Sub
+End Class
