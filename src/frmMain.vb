@@ -86,6 +86,7 @@ Public Class frmMain
         If Log.flagDebug And registryRead("Main", "EnableDebugLog", False) Then frmLog.Show()
 
         Me.flagMessaging = registryRead("Net", "EnableMessaging", False)
+        If Me.flagMessaging Then Me.msg = New WMessage
         Me.myStatus = C_StatusOffline
 
         Me.TopMost = registryRead("Main", "SwrOnTop", False)
