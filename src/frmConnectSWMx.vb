@@ -451,6 +451,12 @@ Public Class frmConnectSWMx
     End Property
 #End Region
 
+    ' Device arrival and removal come to this window, for which SerialHID registered them.
+    Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
+        If m.Msg = WM_DEVICECHANGE AndAlso comm IsNot Nothing Then CType(comm, SerialHID).OnDeviceChange(m)
+        MyBase.WndProc(m)
+    End Sub
+
 #Region "Form Button Events"
 
     '
