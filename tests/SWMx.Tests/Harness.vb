@@ -58,6 +58,16 @@ Public Module Harness
         Return form.Controls.Find(name, True)(0)
     End Function
 
+    ''' <summary>
+    ''' A user's click on a control (a check box checks itself), on the UI thread.
+    ''' </summary>
+    Public Sub UserClick(ByVal control As Func(Of Control))
+        OnUi(Sub()
+                 Dim target As Control = control()
+                 target.GetType().GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, {EventArgs.Empty})
+             End Sub)
+    End Sub
+
     Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 8000) As Boolean
         Dim until As Date = Date.Now.AddMilliseconds(ms)
         While Date.Now < until
@@ -194,5 +204,6 @@ Public MustInherit Class ProgramTest
     Public Sub Dispose() Implements IDisposable.Dispose
         StopProgram()
         StopUnit()
+        Log.flagDebug = False
     End Sub
 End Class
