@@ -136,14 +136,12 @@ Partial Class frmMain
         'tsmRunNet
         '
         Me.tsmRunNet.CheckOnClick = True
-        Me.tsmRunNet.Enabled = False
         Me.tsmRunNet.Name = "tsmRunNet"
         Me.tsmRunNet.Size = New System.Drawing.Size(133, 22)
         Me.tsmRunNet.Text = "Run Server"
         '
         'tsmClientList
         '
-        Me.tsmClientList.Enabled = False
         Me.tsmClientList.Name = "tsmClientList"
         Me.tsmClientList.Size = New System.Drawing.Size(133, 22)
         Me.tsmClientList.Text = "Client List"
