@@ -516,6 +516,7 @@ Public Class frmMain
         ' With DataPwrZero set, samples where both channels show zero forward and peak forward
         ' power are not written.
         If datalogClear And (pwrTot = 0) Then
+            Me.tmrDataLog.Enabled = True
             Exit Sub
         End If
 
