@@ -37,6 +37,8 @@ Public Class frmClientList
         Dim X As Integer = reg.registryRead("Net", "ClientListPosX", 0)
         Dim Y As Integer = reg.registryRead("Net", "ClientListPosY", 0)
         Me.Location = New Point(X, Y)
+        '--- v3.0.4 save UDP port 
+        txtPortUDP.Text = reg.registryRead("Net", "UDPport", 80).ToString
         ' Read and resolved only on the first open. Later opens reuse the list already in memory.
         If clientIpList.IPlist Is Nothing Then
             clientIpList.readIpList()
@@ -49,8 +51,6 @@ Public Class frmClientList
         Catch ex As Exception
             Log.logMsg(MessageType.Error, "NET: frmClientList_Load [" & ex.Message & "].")
         End Try
-        '--- v3.0.4 save UDP port 
-        txtPortUDP.Text = reg.registryRead("Net", "UDPport", 80).ToString
         ' Reset after filling the port box, because setting its text above fires TextChanged and
         ' would otherwise mark the list as edited before the user changes anything.
         flagEdit = False
