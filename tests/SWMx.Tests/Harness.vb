@@ -169,6 +169,8 @@ Public Module Harness
                      End If
                      field.SetValue(forms, Nothing)
                  Next
+                 ' The program's module keeps the client list, which a new process would start without.
+                 clientIpList = New clientList
              End Sub)
     End Sub
 
