@@ -417,15 +417,15 @@ Public Class frmSetUp
         reg.registryWrite("Main", "Debug", ckbDebug.Checked)
         reg.registryWrite("Main", "DebugLogPath", txtDebugLogPath.Text)
 
-        ' Reception restarts before the type 7 commands below are sent.
-        If (frmConnectSWMx.status = 2) Then
-            frmConnectSWMx.startContinuosRxData()
-        End If
-
         ' Only type 7 units receive the channel names and the closing ":502" command.
         If (ReBootRequired And unitType = 7) Then
             sendIfOnLineAck(prepChDescr())
             sendIfOnLineAck(":502" & Chr(13))
+        End If
+
+        ' Reception restarts after the type 7 commands, so their answers are not read by polling.
+        If (frmConnectSWMx.status = 2) Then
+            frmConnectSWMx.startContinuosRxData()
         End If
 
         Log.logTitle("SETUP parameters saved")
