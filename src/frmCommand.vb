@@ -189,6 +189,7 @@ Public Class frmCommand
             Case UnitTypeDef.USB_SWM6_2MB, UnitTypeDef.USB_SWM6_512KB
                 frmConnectSWMx.sendCMD(":36-" & vbCr)
             Case UnitTypeDef.GoLiath
+                frmConnectSWMx.sendCMD(":36-" & vbCr)
             Case Else
                 'Old Style (for SWM6 and SWR600)
                 frmConnectSWMx.sendCMD(":911" & vbCr)
