@@ -34,7 +34,9 @@ Public Module Harness
             ui.Start()
             ready.WaitOne()
         End If
-        Return CType(uiControl.Invoke(f), T)
+        Dim pending As IAsyncResult = uiControl.BeginInvoke(f)
+        If Not pending.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the program's UI thread does not answer")
+        Return CType(uiControl.EndInvoke(pending), T)
     End Function
 
     ''' <summary>
@@ -149,6 +151,7 @@ Public Module Harness
     Public Sub StartProgramLater()
         OnUiLater(Sub() My.Forms.frmMain.Show())
     End Sub
+
 
     ''' <summary>
     ''' Closes the program as its Exit does, then drops every window, so the next start is fresh.
