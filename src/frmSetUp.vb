@@ -528,6 +528,8 @@ Public Class frmSetUp
 
     Private Sub btnExit_Click(sender As System.Object, e As System.EventArgs) Handles btnExit.Click
         'uscita dal modo SETUP
+        ' DialogResult ends ShowDialog: under Mono disposing a modal form leaves the other forms disabled.
+        Me.DialogResult = DialogResult.Cancel
         Me.Dispose()
         Exit Sub
     End Sub
