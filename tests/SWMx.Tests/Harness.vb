@@ -80,6 +80,22 @@ Public Module Harness
     End Function
 
     ''' <summary>
+    ''' The open message boxes with the caption.
+    ''' </summary>
+    Public Function Boxes(ByVal caption As String) As Form()
+        Return OnUi(Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Text = caption).ToArray())
+    End Function
+
+    ''' <summary>
+    ''' Waits for a message box with the caption and clicks its button with the text.
+    ''' </summary>
+    Public Sub Answer(ByVal caption As String, ByVal button As String)
+        Assert.True(WaitFor(Function() Boxes(caption).Any()), caption)
+        Dim box As Form = Boxes(caption).Last()
+        OnUi(Sub() CType(box.Controls.Cast(Of Control).First(Function(c) c.Text = button), Button).PerformClick())
+    End Sub
+
+    ''' <summary>
     ''' Starts the unit stand-in with fresh memory; args are its unit ID, firmware and TFT mode.
     ''' </summary>
     Public Sub StartUnit(ByVal ParamArray args() As String)
@@ -157,6 +173,17 @@ Public Module Harness
     ''' Closes the program as its Exit does, then drops every window, so the next start is fresh.
     ''' </summary>
     Public Sub StopProgram()
+        ' Mono's modal loops check for their closed window only after a dispatched message, and the
+        ' test's calls are not dispatched: the innermost dialog is closed and the windows repainted
+        ' until every ShowDialog has returned.
+        Assert.True(WaitFor(Function() OnUi(Function()
+                                                Dim dialog As Form = runningDialog()
+                                                If dialog IsNot Nothing Then dialog.Close()
+                                                For Each form As Form In Application.OpenForms
+                                                    form.Invalidate()
+                                                Next
+                                                Return dialog Is Nothing
+                                            End Function)), "a dialog does not close")
         ' Streaming stops first: a frame for a closed main window would end in an error message.
         OnUi(Sub()
                  Dim forms As Object = My.Forms
@@ -176,6 +203,17 @@ Public Module Harness
                  clientIpList = New clientList
              End Sub)
     End Sub
+
+    ''' <summary>
+    ''' The window of the innermost ShowDialog still running on the UI thread, which Mono keeps as
+    ''' the thread's application context; Nothing in the harness's own loop.
+    ''' </summary>
+    Private Function runningDialog() As Form
+        Dim thread As Type = GetType(Application).GetNestedType("MWFThread", BindingFlags.NonPublic)
+        Dim current As Object = thread.GetProperty("Current", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(Nothing)
+        Dim context As ApplicationContext = CType(thread.GetProperty("Context", BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(current), ApplicationContext)
+        Return If(context Is Nothing, Nothing, context.MainForm)
+    End Function
 
     ''' <summary>
     ''' The meter panels keep redraw timers of their own, which a disposed panel must not get.
