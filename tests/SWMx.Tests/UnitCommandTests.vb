@@ -127,6 +127,7 @@ Public Class UnitCommandTests
         Assert.True(UnitGot(":4400120"))
 
         OnUi(Sub() setUp.btnExit.PerformClick())
+        Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmMain.Enabled)))
     End Sub
 
     ''' <summary>
