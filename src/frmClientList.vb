@@ -112,6 +112,9 @@ Public Class frmClientList
         lblStatus.Text = "Deleting row ..."
         ' The grid row index is used as the list index, and a current row must exist.
         clientIpList.deleteIpRow(dgvIP.CurrentRow.Index)
+        ' The form keeps one CurrencyManager for the list: told of the change, its position does not
+        ' stay past the end when the grid binds again.
+        CType(BindingContext(clientIpList.IPlist), CurrencyManager).Refresh()
         dgvIP.DataSource = Nothing
         Call attachIpList()
         flagEdit = True

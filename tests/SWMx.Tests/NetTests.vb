@@ -78,8 +78,12 @@ Public Class NetTests
                  Dim grid As DataGridView = CType(Ctl(My.Forms.frmClientList, "dgvIP"), DataGridView)
                  CType(Ctl(My.Forms.frmClientList, "btnAddRow"), Button).PerformClick()
                  CType(Ctl(My.Forms.frmClientList, "btnAddRow"), Button).PerformClick()
-                 grid.CurrentCell = grid.Rows(1).Cells(0)
+                 grid.CurrentCell = grid.Rows(2).Cells(0)
                  CType(Ctl(My.Forms.frmClientList, "btnDelete"), Button).PerformClick()
+             End Sub)
+        Assert.Equal("me IP1", String.Join(" ", OnUi(Function() CType(Ctl(My.Forms.frmClientList, "dgvIP"), DataGridView).Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value))))
+        OnUi(Sub()
+                 Dim grid As DataGridView = CType(Ctl(My.Forms.frmClientList, "dgvIP"), DataGridView)
                  grid.Rows(1).Cells(0).Value = "radio"
                  grid.Rows(1).Cells(1).Value = "127.0.0.1:7001"
                  grid.Rows(1).Cells(2).Value = True
