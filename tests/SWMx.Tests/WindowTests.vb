@@ -45,6 +45,9 @@ Public Class WindowTests
     Public Sub About_shows_the_program_and_unit_versions()
         StartUnit()
         StartProgram()
+        ' The main window first opens wider than its fixed size, with room for the whole menu bar.
+        Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmMain.Width = My.Forms.frmMain.MaximumSize.Width)))
+        Assert.Equal(ToolStripItemPlacement.Main, OnUi(Function() My.Forms.frmMain.tsmAbout.Placement))
         OnUiLater(Sub() My.Forms.frmMain.tsmAbout.PerformClick())
 
         Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmAbout.Visible)))
