@@ -34,6 +34,8 @@ Public Class frmMain
             logMsg(LogMsgINFO, "SWR: Switch OFF SWMx unit.")
             frmConnectSWMx.sendCMD(":911" & vbCr)
         End If
+        ' Offline there is no polling to stop, and no unit to release.
+        If frmConnectSWMx.status = C_StatusOnline Then Call disconnect()
         Call saveStatus()
 
         If Me.UdpClient IsNot Nothing Then Me.UdpClient.Close()

@@ -1,3 +1,6 @@
+Imports System.Net
+Imports System.Net.Sockets
+
 Public Class DebugAndExitTests
     Inherits ProgramTest
 
@@ -54,12 +57,17 @@ Public Class DebugAndExitTests
     End Sub
 
     <Fact>
-    Public Sub Exit_switches_the_unit_off_when_set_and_keeps_the_windows_places()
+    Public Sub Exit_stops_the_polling_switches_the_unit_off_when_set_and_keeps_the_windows_places()
+        Dim client As New UdpClient(New IPEndPoint(IPAddress.Loopback, 0))
+        client.Client.ReceiveTimeout = 3000
+        reg.registryWrite("Net", "IP0", "{me}{127.0.0.1:" & CType(client.Client.LocalEndPoint, IPEndPoint).Port & "}{True}")
+        reg.registryWrite("Net", "EnableUDPSend", True)
         reg.registryWrite("Main", "ExitAndSwitchOff", True)
         reg.registryWrite("Main", "OnAirVisible", True)
         reg.registryWrite("Frequency", "Visible", True)
-        StartUnit()
-        StartProgram()
+        startWithDebugLog()
+        Typed("A 100 4")
+        client.Receive(New IPEndPoint(IPAddress.Any, 0))
         OnUi(Sub()
                  My.Forms.frmMain.Location = New Point(30, 400)
                  My.Forms.frmOnAir.Location = New Point(500, 600)
@@ -69,10 +77,15 @@ Public Class DebugAndExitTests
 
         StopProgram()
         Assert.True(UnitGot(":911"))
+        ' A frame that reached the closed program would log an error or open a message box.
+        Thread.Sleep(1000)
+        Assert.DoesNotContain("ERROR data", File.ReadAllText(Path.Combine(logFolder, DEBUG_LOG_FILENAME)))
+        Assert.Empty(Boxes("Unexpected Exception"))
         StartProgram()
         Assert.Equal(New Point(30, 400), OnUi(Function() My.Forms.frmMain.Location))
         Assert.Equal(New Point(500, 600), OnUi(Function() My.Forms.frmOnAir.Location))
         Assert.Equal(New Point(700, 500), OnUi(Function() My.Forms.frmFrequency.Location))
+        client.Close()
     End Sub
 
     <Fact>

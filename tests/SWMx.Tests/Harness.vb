@@ -184,13 +184,9 @@ Public Module Harness
                                                 Next
                                                 Return dialog Is Nothing
                                             End Function)), "a dialog does not close")
-        ' Streaming stops first: a frame for a closed main window would end in an error message.
         OnUi(Sub()
                  Dim forms As Object = My.Forms
-                 If My.Forms.m_frmMain IsNot Nothing Then
-                     My.Forms.frmConnectSWMx.stopContinuosRxData()
-                     My.Forms.frmMain.Close()
-                 End If
+                 If My.Forms.m_frmMain IsNot Nothing Then My.Forms.frmMain.Close()
                  For Each field As FieldInfo In forms.GetType().GetFields()
                      Dim form As Form = TryCast(field.GetValue(forms), Form)
                      If form IsNot Nothing Then

@@ -54,10 +54,7 @@ Public Class UnitCommandTests
              End Sub)
         Assert.True(OnUi(Function() menuItem(menu, "tsmScale2").Checked And Not menuItem(menu, "tsmAutoscale").Checked))
 
-        OnUi(Sub()
-                 My.Forms.frmConnectSWMx.stopContinuosRxData()
-                 menuItem(menu, "tsmExit").PerformClick()
-             End Sub)
+        OnUi(Sub() menuItem(menu, "tsmExit").PerformClick())
         Assert.True(OnUi(Function() My.Forms.m_frmMain.IsDisposed))
     End Sub
 
