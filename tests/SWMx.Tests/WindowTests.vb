@@ -22,7 +22,9 @@ Public Class WindowTests
     Public Sub Channel_buttons_and_panel_minimize_toggle_the_windows_and_their_places_are_kept()
         StartUnit()
         StartProgram()
-
+        ' The window manager takes the new windows a moment after the start, and then activates one;
+        ' a window minimized and moved before that can report a place of the window manager's at Exit.
+        Assert.True(WaitFor(Function() OnUi(Function() Form.ActiveForm IsNot Nothing)))
         OnUi(Sub() My.Forms.frmMain.btnChA.PerformClick())
         Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmChA.WindowState) = FormWindowState.Minimized))
         OnUi(Sub() My.Forms.frmMain.btnChA.PerformClick())
