@@ -19,7 +19,7 @@ Public Class SerialHID
 
     ''' <summary>
     ''' Shared result flag: SendOutputReports, ReadInputReports and FindTheHid all overwrite it, and
-    ''' OnDataCollect reads it right after each call instead of a return value.
+    ''' OnDataCollect reads it right after each call, inside its lock, instead of a return value.
     ''' </summary>
     Dim success As Boolean = False
     ''' <summary>
@@ -664,16 +664,25 @@ Public Class SerialHID
         Try
             ' send ':12'
             If Not transferInProgress Then
-                ' OUTPUT
-                SendOutputReports(CommonFunctions.StrToByteArray(":12" & ChrW(&HD)))
+                Dim sent As Boolean
+                Dim received As Boolean
+                ' frmConnectSWMx takes this lock for its own exchanges too, so each reply is read
+                ' by the one that asked for it, and success is not overwritten in between.
+                SyncLock Me
+                    ' OUTPUT
+                    sent = SendOutputReports(CommonFunctions.StrToByteArray(":12" & ChrW(&HD)))
+                    ' INPUT
+                    If sent Then
+                        comBuffer = ReadInputReports(False)
+                        received = success
+                    End If
+                End SyncLock
                 ' Leaves before the restart at the end, so the timer stays stopped and busy stays
                 ' True. Polling resumes only through resumeRX.
-                If Not success Then
+                If Not sent Then
                     Exit Sub
                 Else
-                    ' INPUT
-                    comBuffer = ReadInputReports(False)
-                    If Not success Then
+                    If Not received Then
                         Log.logMsg(MessageType.Error, "HID: collect data ERROR device not connected.")
                         ' Same as above: polling stays halted until resumeRX.
                         Exit Sub

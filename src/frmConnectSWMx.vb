@@ -259,13 +259,16 @@ Public Class frmConnectSWMx
         Log.logMsg(2, "CON: SendACK [" & msg & "].")
         '
         For cnt = 1 To 3                                'do 3 attempts in delivering and receive
-            If comm.WriteData(msg) Then
-                '                 
-                System.Threading.Thread.Sleep(myDelay)    ' wait some time to let board answer  
-                receive = comm.readLine()
-                ' hope to receive an "ACK "
-                If receive = ":ACK " Then Exit For       'gottcha    
-            End If
+            ' The lock keeps the polling's exchange (SerialHID.OnDataCollect) out of this one.
+            SyncLock comm
+                If comm.WriteData(msg) Then
+                    '                 
+                    System.Threading.Thread.Sleep(myDelay)    ' wait some time to let board answer  
+                    receive = comm.readLine()
+                    ' hope to receive an "ACK "
+                    If receive = ":ACK " Then Exit For       'gottcha    
+                End If
+            End SyncLock
 
             'didn't got the ACK, then recycle in the serial link and try again
             Log.logMsg(3, "CON: SendACK retry [" & cnt.ToString & "].")
@@ -295,10 +298,12 @@ Public Class frmConnectSWMx
 
         For cnt = 1 To 3                                'do 3 attempts in delivering and receive
             'try to bypass serial TX problems
-            comm.WriteData(msg)
-            '                 
-            System.Threading.Thread.Sleep(myDelay)    ' wait some time to let board answer  
-            receive = comm.readLine()
+            SyncLock comm
+                comm.WriteData(msg)
+                '                 
+                System.Threading.Thread.Sleep(myDelay)    ' wait some time to let board answer  
+                receive = comm.readLine()
+            End SyncLock
             ' Any non-empty reply is accepted. Its content is not checked here; callers such as
             ' testHid match it themselves.
             If receive <> "" Then Exit For
@@ -319,7 +324,9 @@ Public Class frmConnectSWMx
     'send only
     Public Function sendCMD(ByVal msg As String) As Boolean
         Log.logMsg(2, "CON: SendCMD [" & msg & "].")
-        Return comm.WriteData(msg)
+        SyncLock comm
+            Return comm.WriteData(msg)
+        End SyncLock
     End Function
 
     'receive only
@@ -378,10 +385,12 @@ Public Class frmConnectSWMx
         '
         ' this will call the HID version and not the serial version
         '
-        comm.SendOutputReports(CommonFunctions.StrToByteArray(msg))
-        '                 
-        System.Threading.Thread.Sleep(myDelay)            ' wait some time to let board answer  
-        bufferRX = CType(comm.ReadInputReports(False), Byte())
+        SyncLock comm
+            comm.SendOutputReports(CommonFunctions.StrToByteArray(msg))
+            '                 
+            System.Threading.Thread.Sleep(myDelay)            ' wait some time to let board answer  
+            bufferRX = CType(comm.ReadInputReports(False), Byte())
+        End SyncLock
         '
         'copy answer to temp buffer
         '
@@ -425,7 +434,9 @@ Public Class frmConnectSWMx
         '
         ' this will call the HID version and not the serial version
         '
-        Return comm.SendOutputReports(bufferTX)
+        SyncLock comm
+            Return comm.SendOutputReports(bufferTX)
+        End SyncLock
 
     End Function
 
