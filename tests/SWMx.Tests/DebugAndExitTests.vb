@@ -73,7 +73,7 @@ Public Class DebugAndExitTests
                  My.Forms.frmOnAir.Location = New Point(500, 600)
                  My.Forms.frmFrequency.Location = New Point(700, 500)
              End Sub)
-        Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmMain.Location = New Point(30, 400) And My.Forms.frmFrequency.Location = New Point(700, 500))))
+        Assert.True(WaitFor(Function() Placed(Function() My.Forms.frmMain, New Point(30, 400)) And Placed(Function() My.Forms.frmOnAir, New Point(500, 600)) And Placed(Function() My.Forms.frmFrequency, New Point(700, 500))))
 
         StopProgram()
         Assert.True(UnitGot(":911"))

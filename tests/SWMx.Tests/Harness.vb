@@ -70,6 +70,23 @@ Public Module Harness
              End Sub)
     End Sub
 
+    ''' <summary>
+    ''' True once the window manager has taken the window and the window system shows it where the
+    ''' program's Location says (and at the place, when one is given). Mono sets Location at once on
+    ''' a move, and reads the place back from the window system at the window's next event, so a
+    ''' move that the window manager has not made yet can still be undone there.
+    ''' </summary>
+    Public Function Placed(ByVal window As Func(Of Form), Optional ByVal place As Point? = Nothing) As Boolean
+        Return OnUi(Function()
+                        Dim form As Form = window()
+                        Dim forms As Assembly = GetType(Form).Assembly
+                        Dim hwnd As Object = forms.GetType("System.Windows.Forms.Hwnd").GetMethod("ObjectFromHandle").Invoke(Nothing, {form.Handle})
+                        If Not CBool(hwnd.GetType().GetProperty("Reparented").GetValue(hwnd)) Then Return False
+                        Dim shown As Object = forms.GetType("System.Windows.Forms.XplatUIX11").GetMethod("GetTopLevelWindowLocation", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, {hwnd})
+                        Return CType(shown, Point) = form.Location And form.Location = place.GetValueOrDefault(form.Location)
+                    End Function)
+    End Function
+
     Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 8000) As Boolean
         Dim until As Date = Date.Now.AddMilliseconds(ms)
         While Date.Now < until
@@ -121,7 +138,12 @@ Public Module Harness
                                                 End SyncLock
                                             End Sub
         unit.BeginOutputReadLine()
-        Assert.True(WaitFor(Function() File.Exists(devicesFile)), "the unit stand-in did not start")
+        ' The unit says so once it has published itself whole.
+        Assert.True(WaitFor(Function()
+                                SyncLock unitLog
+                                    Return unitLog.Any(Function(l) l.StartsWith("SWMx unit "))
+                                End SyncLock
+                            End Function), "the unit stand-in did not start")
     End Sub
 
     ''' <summary>

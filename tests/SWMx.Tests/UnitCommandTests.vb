@@ -38,6 +38,8 @@ Public Class UnitCommandTests
         StartProgram()
         OnUi(Sub() My.Forms.frmMain.btnCommand.PerformClick())
         Dim menu As ContextMenuStrip = OnUi(Function() My.Forms.frmChA.panelChA.ContextMenuStrip)
+        ' The panel has the unit's range (auto) from its first reading on.
+        Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmChA.panelChA.meterData.fsScala) = 0))
 
         OnUi(Sub() menu.Show(My.Forms.frmChA.panelChA, New Point(10, 10)))
         Assert.Equal({"100W", "1KW"}, OnUi(Function() {menuItem(menu, "tsmScale1").Text, menuItem(menu, "tsmScale2").Text}))
@@ -84,7 +86,10 @@ Public Class UnitCommandTests
             If Not enabled Then Continue For
             OnUi(Sub() CType(Ctl(form, name), Object).PerformClick())
             Assert.True(UnitGot(button.Value), name)
-            If Not name.StartsWith("btnLCD") Then Assert.True(WaitFor(Function() syncedAfter(button.Value)), name)
+            If name.StartsWith("btnLCD") Then Continue For
+            Assert.True(WaitFor(Function() syncedAfter(button.Value)), name)
+            ' Polling goes on beside the command, and sendAck still reads the unit's ACK itself.
+            Assert.Equal(1, unitGotCount(button.Value))
         Next
     End Sub
 
@@ -167,7 +172,8 @@ Public Class UnitCommandTests
         Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmMain.Enabled And Not My.Forms.frmSetUp.Visible)))
         OnUiLater(Sub() My.Forms.frmMain.tsmSetUp.PerformClick())
         Answer("SWR Meter", "OK")
-        Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmSetUp.Visible)))
+        ' Load goes on after the box and fills the names from the settings.
+        Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmSetUp.Visible And My.Forms.frmSetUp.PanelSetUpChannel0.tbChannelDesc.Text = "Channel A")))
         Assert.False(OnUi(Function() My.Forms.frmSetUp.gbBridgeParameters.Enabled Or My.Forms.frmSetUp.gbFreq.Enabled))
         OnUi(Sub() My.Forms.frmSetUp.PanelSetUpChannel0.tbChannelDesc.Text = "HF")
         callSetUp("updateParameters")

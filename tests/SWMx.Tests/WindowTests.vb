@@ -22,9 +22,8 @@ Public Class WindowTests
     Public Sub Channel_buttons_and_panel_minimize_toggle_the_windows_and_their_places_are_kept()
         StartUnit()
         StartProgram()
-        ' The window manager takes the new windows a moment after the start, and then activates one;
-        ' a window minimized and moved before that can report a place of the window manager's at Exit.
-        Assert.True(WaitFor(Function() OnUi(Function() Form.ActiveForm IsNot Nothing)))
+        ' The window manager takes the new windows a moment after the start.
+        Assert.True(WaitFor(Function() Placed(Function() My.Forms.frmChA)))
         OnUi(Sub() My.Forms.frmMain.btnChA.PerformClick())
         Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmChA.WindowState) = FormWindowState.Minimized))
         OnUi(Sub() My.Forms.frmMain.btnChA.PerformClick())
@@ -34,7 +33,7 @@ Public Class WindowTests
         Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmChB.WindowState) = FormWindowState.Minimized))
         Assert.Equal(FlatStyle.System, OnUi(Function() My.Forms.frmMain.btnChB.FlatStyle))
         OnUi(Sub() My.Forms.frmChA.Location = New Point(200, 300))
-        Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmChA.Location) = New Point(200, 300)))
+        Assert.True(WaitFor(Function() Placed(Function() My.Forms.frmChA, New Point(200, 300))))
 
         StopProgram()
         StartProgram()
