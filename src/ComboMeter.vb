@@ -54,12 +54,14 @@ Public Class ComboMeter
 
         ' Clean up object
         canvas.Dispose()
+        origBitmap.Dispose()
     End Sub
 
     ' (2) get each item from ImageList
     Private Sub ComboMeter_DrawItem(ByVal sender As Object, ByVal e As DrawItemEventArgs) Handles Me.DrawItem
         ' Index is -1 when there is no item to draw.
         If e.Index <> -1 Then
+            e.DrawBackground()
             e.Graphics.DrawImage(ImageList1.Images(e.Index), e.Bounds.Left, e.Bounds.Top)
             ' The name starts right after the picture, at the image width.
             e.Graphics.DrawString(" " & Items.Item(e.Index).ToString, Me.Font, Brushes.Black, New RectangleF(ImageList1.ImageSize.Width, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height))

@@ -31,8 +31,8 @@ Module CustomFont
             ' Configure font render pointer with our loaded font
             _pfc.AddMemoryFont(FontMemPointer, My.Resources.sellenia_c2.Length)
 
-            ' Done with the font so free it
-            System.Runtime.InteropServices.Marshal.FreeCoTaskMem(FontMemPointer)
+            ' The collection reads the font from this memory for as long as it lives, so the
+            ' memory is kept and never freed.
         Catch ex As System.Exception
         End Try
     End Sub

@@ -22,6 +22,7 @@ Public Class Panel1Meter
     Private needlePwrLine, needlePwrMaxLine, needleSwrLine As Needle.dataNeedle
 
     Private meterPic As Bitmap
+    Private newMeterpic As Bitmap           'meterPic as loaded, without description and box
     Private font1, font2, font3 As Font
     Private _brush As SolidBrush
     Private brush0, brush1, brush2, brush3 As SolidBrush
@@ -62,11 +63,14 @@ Public Class Panel1Meter
     End Sub
     ''' <summary>
     ''' The description and the readout box are drawn into meterPic itself. redraw therefore gets
-    ''' them with the background and does not draw them again.
+    ''' them with the background and does not draw them again. Each call starts again from the
+    ''' background as loaded, so a new channel's description replaces the old one.
     ''' </summary>
     Private Sub refreshMeterPic()
+        If newMeterpic Is Nothing Then newMeterpic = New Bitmap(meterPic)
         Dim gr As Graphics = Graphics.FromImage(meterPic)
-        gr.DrawImage(meterPic, 0, 0)
+        gr.Clear(Color.Transparent)
+        gr.DrawImage(newMeterpic, 0, 0)
         gr.DrawString(dataRead.channelConfig(channelNumber).channelDescription, font1, brush0, 10, 175)
 
         Dim rect As Rectangle
@@ -86,16 +90,17 @@ Public Class Panel1Meter
 
         Dim context As BufferedGraphicsContext = BufferedGraphicsManager.Current
 
-        Dim grp As BufferedGraphics = context.Allocate(Me.CreateGraphics, Me.DisplayRectangle)
+        Dim g As Graphics = Me.CreateGraphics
+        Dim grp As BufferedGraphics = context.Allocate(g, Me.DisplayRectangle)
         grp.Graphics.DrawImage(meterPic, 0, 0)
 
         Dim bmp As Bitmap
         ' An active SWR alarm turns on the lamp and also turns both readouts red.
         If channelData.swrAlarm <> 0 Then
-            bmp = New Bitmap(My.Resources.red_on)
+            bmp = My.Resources.red_on
             _brush = System.Drawing.Brushes.Red
         Else
-            bmp = New Bitmap(My.Resources.red_off)
+            bmp = My.Resources.red_off
             _brush = brush3
         End If
         grp.Graphics.DrawImage(bmp, 265, 135, 20, 20)
@@ -126,6 +131,10 @@ Public Class Panel1Meter
 
         grp.Render()
         grp.Dispose()
+        g.Dispose()
+        bmp.Dispose()
+        pen1.Dispose()
+        pen2.Dispose()
         context.Dispose()
 
     End Sub
@@ -258,7 +267,8 @@ Public Class Panel1Meter
         tmrDownBlack.Stop()
         If wFwdBlack = channelData.wFwd Then Exit Sub
         wFwdBlack = CSng(Math.Round(wFwdBlack - dataRead.channelConfig(chNumber).peakDown * channelData.fattScalaWatt, 1))
-        If wFwdBlack < channelData.wFwd Then
+        ' With peakDown at zero nothing decays, so the needle goes to the live reading at once.
+        If wFwdBlack < channelData.wFwd Or dataRead.channelConfig(chNumber).peakDown = 0 Then
             wFwdBlack = channelData.wFwd
 
         Else

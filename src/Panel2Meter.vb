@@ -75,10 +75,13 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
     Private Sub refreshMeterPic()
 
 
+        ' keep the background picture as loaded, without description and box
+        If newMeterpic Is Nothing Then newMeterpic = New Bitmap(meterPic)
         Dim gx = Graphics.FromImage(meterPic)
 
         ' draw the background picture
-        gx.DrawImage(meterPic, 0, 0)
+        gx.Clear(Color.Transparent)
+        gx.DrawImage(newMeterpic, 0, 0)
 
         ' draw the channel description
         gx.DrawString(dataRead.channelConfig(channelNumber).channelDescription, font1, brush0, 25, 130)
@@ -110,7 +113,8 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
         Dim cntx As BufferedGraphicsContext = BufferedGraphicsManager.Current
         ' The frame is composed off-screen and copied in one Render, which avoids flicker at the
         ' 10 ms redraw rate.
-        Dim Buffer As BufferedGraphics = cntx.Allocate(CreateGraphics(), DisplayRectangle)
+        Dim gx As Graphics = CreateGraphics()
+        Dim Buffer As BufferedGraphics = cntx.Allocate(gx, DisplayRectangle)
 
         ' Redraw background
         Buffer.Graphics.DrawImage(meterPic, 0, 0)
@@ -130,10 +134,10 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
 
         ' check if the Alarm Swr is active
         If channelData.swrAlarm <> 0 Then
-            bm = New Bitmap(My.Resources.red_on)
+            bm = My.Resources.red_on
             _brush = Brushes.Red
         Else
-            bm = New Bitmap(My.Resources.red_off)
+            bm = My.Resources.red_off
             _brush = brush3
         End If
 
@@ -158,6 +162,10 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
 
         Buffer.Render()
         Buffer.Dispose()
+        gx.Dispose()
+        bm.Dispose()
+        penWatt.Dispose()
+        penWattMax.Dispose()
         cntx.Dispose()
 
     End Sub
@@ -294,7 +302,8 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
             Exit Sub
         End If
         wFwdBlack = Math.Round(wFwdBlack - (dataRead.channelConfig(chNumber).peakDown * channelData.fattScalaWatt), 1)
-        If wFwdBlack < channelData.wFwd Then
+        ' A peakDown of 0 decays nothing, so the needle goes to the live reading at once.
+        If wFwdBlack < channelData.wFwd Or dataRead.channelConfig(chNumber).peakDown = 0 Then
             wFwdBlack = channelData.wFwd
             Exit Sub
         End If

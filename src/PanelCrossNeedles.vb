@@ -63,14 +63,17 @@ Partial Public Class PanelCrossNeedles
 
     ''' <summary>
     ''' Draws straight onto meterPic, which is also the BackgroundImage and the base of every
-    ''' redraw, so the label and box persist until the bitmap is replaced.
+    ''' redraw, so the label and box persist until the next call, which starts again from the
+    ''' picture as loaded.
     ''' </summary>
     Private Sub refreshMeterPic()
         Dim g As Graphics
 
+        If newMeterpic Is Nothing Then newMeterpic = New Bitmap(meterPic)
         g = Graphics.FromImage(meterPic)
 
-        g.DrawImage(meterPic, 0, 0)
+        g.Clear(Color.Transparent)
+        g.DrawImage(newMeterpic, 0, 0)
 
         g.DrawString(dataRead.channelConfig(channelNumber).channelDescription, font1, brush0, 25, 130)
 
@@ -89,7 +92,8 @@ Partial Public Class PanelCrossNeedles
         Dim pen1 As Pen = New Pen(Color.Black, 2)
 
         Dim currentContext As BufferedGraphicsContext = BufferedGraphicsManager.Current
-        Dim Buffer As BufferedGraphics = currentContext.Allocate(Me.CreateGraphics(), Me.DisplayRectangle)
+        Dim g As Graphics = Me.CreateGraphics()
+        Dim Buffer As BufferedGraphics = currentContext.Allocate(g, Me.DisplayRectangle)
 
         Buffer.Graphics.DrawImage(meterPic, 0, 0)
         ' Only the SWR text uses this brush, so only it turns red on alarm.
@@ -135,6 +139,8 @@ Partial Public Class PanelCrossNeedles
 
         Buffer.Render()
         Buffer.Dispose()
+        g.Dispose()
+        pen1.Dispose()
         currentContext.Dispose()
 
 

@@ -15,6 +15,7 @@ Partial Public Class PanelDigital
     Dim needlePwrLine, needleSwrLine As Needle.dataNeedle
 
     Dim meterPic As Bitmap
+    Dim newMeterpic As Bitmap   'meterPic as loaded, without the description
 
     Dim font1 As Font
     Dim font2 As Font
@@ -54,10 +55,13 @@ Partial Public Class PanelDigital
 
     Private Sub refreshMeterPic()
         Dim g As Graphics
+        If newMeterpic Is Nothing Then newMeterpic = New Bitmap(meterPic)
         g = Graphics.FromImage(meterPic)
-        g.DrawImage(meterPic, 0, 0)
+        g.Clear(Color.Transparent)
+        g.DrawImage(newMeterpic, 0, 0)
         ' The description is drawn into meterPic itself, so every later redraw shows it as
-        ' background.
+        ' background. meterPic starts again from the picture as loaded, so a new channel's
+        ' description replaces the old one.
         g.DrawString(dataRead.channelConfig(channelNumber).channelDescription, font1, brush0, 10, 80)
         g.Dispose()
     End Sub
@@ -70,17 +74,18 @@ Partial Public Class PanelDigital
         Dim pen As Pen = New System.Drawing.Pen(System.Drawing.Color.Black, 2)
 
         context = BufferedGraphicsManager.Current
-        bufMeter = context.Allocate(Me.CreateGraphics(), Me.DisplayRectangle)
+        Dim g As Graphics = Me.CreateGraphics()
+        bufMeter = context.Allocate(g, Me.DisplayRectangle)
         bufMeter.Graphics.DrawImage(meterPic, 0, 0)
 
         Dim img As Bitmap
         ' The alarm switches the lamp, bar colour and text brush together.
         If CBool(channelData.swrAlarm) Then
-            img = New Bitmap(My.Resources.red_on)
+            img = My.Resources.red_on
             Me.PwrBar1.ProgressBarColor = Color.Red
             _brush = Brushes.Red
         Else
-            img = New Bitmap(My.Resources.red_off)
+            img = My.Resources.red_off
             Me.PwrBar1.ProgressBarColor = Color.Black
             _brush = Brushes.Black
         End If
@@ -117,6 +122,9 @@ Partial Public Class PanelDigital
 
         bufMeter.Render()
         bufMeter.Dispose()
+        g.Dispose()
+        img.Dispose()
+        pen.Dispose()
         context.Dispose()
 
     End Sub

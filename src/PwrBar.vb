@@ -70,7 +70,7 @@ Public Class PwrBar
         ' StepScaleText must be positive, because a step of 0 never advances. Scale_100 gives
         ' labels 0, 25, 50, 75 and 100.
         For i = _Minimun To _Maximun Step _StepScaleText
-            g.DrawString((i).ToString, stringFont, Brushes.Black, stringLocation.X + step2 * i, stringLocation.Y)
+            g.DrawString((i).ToString, stringFont, Brushes.Black, stringLocation.X + step2 * (i - _Minimun), stringLocation.Y)
         Next
 
         'geometro l'effetto tacca
@@ -81,12 +81,13 @@ Public Class PwrBar
         ' partial step is dropped.
         With usableRect
             For i = _Minimun To _Value Step _StepScale
-                g.FillRectangle(barBrush, (.X + step2 * i), .Y, width, .Height - 20)
+                g.FillRectangle(barBrush, (.X + step2 * (i - _Minimun)), .Y, width, .Height - 20)
             Next i
         End With
 
         'mostro il massimo di potenza raggiunto sulla barra
-        g.DrawRectangle(Pens.Red, usableRect.X + step2 * _ValueMax, usableRect.Y, width, usableRect.Height - 20)
+        g.DrawRectangle(Pens.Red, usableRect.X + step2 * (_ValueMax - _Minimun), usableRect.Y, width, usableRect.Height - 20)
+        stringFont.Dispose()
 
     End Sub
 

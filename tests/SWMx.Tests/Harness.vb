@@ -236,7 +236,7 @@ Public Module Harness
     ''' <summary>
     ''' The meter panels keep redraw timers of their own, which a disposed panel must not get.
     ''' </summary>
-    Private Sub stopTimers(ByVal control As Control)
+    Public Sub stopTimers(ByVal control As Control)
         For Each field As FieldInfo In control.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
             Dim timer As Windows.Forms.Timer = TryCast(field.GetValue(control), Windows.Forms.Timer)
             If timer IsNot Nothing Then timer.Dispose()

@@ -33,4 +33,49 @@ Public Class MeteringTests
         Assert.Equal(0!, channel(1).wFwd)
         Assert.Equal("--.--", versionFW)
     End Sub
+
+    <Theory>
+    <InlineData(0)>
+    <InlineData(2)>
+    Public Sub With_PeakDown_0_the_live_needle_follows_a_falling_reading(ByVal meter As Integer)
+        reg.registryWrite("ChA", "Meter", meter)
+        reg.registryWrite("ChA", "PeakDown", 0)
+        StartUnit()
+        StartProgram()
+        Dim panel As panelBaseClass = OnUi(Function() My.Forms.frmChA.panelChA)
+        Dim needle As Reflection.FieldInfo = panel.GetType().GetField("wFwdBlack", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+
+        Typed("A 100 4")
+        Assert.True(WaitFor(Function() OnUi(Function() CSng(needle.GetValue(panel))) = 100))
+        Typed("A 10 0")
+        Assert.True(WaitFor(Function() OnUi(Function() CSng(needle.GetValue(panel))) = 10))
+    End Sub
+
+    ''' <summary>
+    ''' A panel whose channel is set again, to another channel, draws that channel's name on the
+    ''' background as loaded, as a new panel of that channel does.
+    ''' </summary>
+    <Fact>
+    Public Sub A_panels_channel_set_again_shows_that_channels_name_alone()
+        dataRead.readLocalConfig()
+        Dim kinds() As Func(Of Integer, panelBaseClass) = {Function(ch) New Panel2Meter(0, ch), Function(ch) New Panel1Meter(2, ch),
+                                                           Function(ch) New PanelDigital(ch), Function(ch) New PanelCrossNeedles(0, ch)}
+        For Each kind As Func(Of Integer, panelBaseClass) In kinds
+            Dim differs As String = OnUi(Function()
+                                             Dim panels() As panelBaseClass = {kind(0), kind(1)}
+                                             panels(0).channelNumber = 0
+                                             panels(0).channelNumber = 1
+                                             panels(1).channelNumber = 1
+                                             Dim a As Bitmap = CType(panels(0).BackgroundImage, Bitmap)
+                                             Dim b As Bitmap = CType(panels(1).BackgroundImage, Bitmap)
+                                             Dim equal As Boolean = Enumerable.Range(0, a.Width * a.Height).All(Function(k) a.GetPixel(k Mod a.Width, k \ a.Width) = b.GetPixel(k Mod a.Width, k \ a.Width))
+                                             For Each panel As panelBaseClass In panels
+                                                 stopTimers(panel)
+                                                 panel.Dispose()
+                                             Next
+                                             Return If(equal, "", panels(0).GetType().Name)
+                                         End Function)
+            Assert.Equal("", differs)
+        Next
+    End Sub
 End Class
