@@ -138,10 +138,11 @@ Module CommonFunctions
     Function ThousandSeparator() As String
         Dim result As Integer
         ' The buffer is pre-filled to 10 characters so the ANSI call has room to write into it.
-        ' cchData must match this length. A return of 0 yields an empty string.
+        ' cchData must match this length. The count returned includes the terminating null,
+        ' which is left out. A return of 0 yields an empty string.
         Dim Separator As String = New String("a"c, 10)
         result = GetLocaleInfo(LOCALE_USER_DEFAULT, LOCALE_STHOUSAND, Separator, 10)
-        ThousandSeparator = Microsoft.VisualBasic.Left(Separator, result)
+        ThousandSeparator = Microsoft.VisualBasic.Left(Separator, Math.Max(result - 1, 0))
     End Function
 
     Function decimalSeparator() As String

@@ -3,7 +3,8 @@ Public Class frmClientList
     Private Sub frmClientList_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If flagEdit = True Then
             clientIpList.saveIpList()
-            '--- v3.0.4 save UDP port
+            '--- v3.0.4 save UDP port; a box that holds no number keeps the saved port
+            If Not IsNumeric(txtPortUDP.Text) Then txtPortUDP.Text = reg.registryRead("Net", "UDPport", 80).ToString
             reg.registryWrite("Net", "UDPport", CInt(txtPortUDP.Text))
             Log.logMsg(MessageType.Normal, "NET: UDP port [" & txtPortUDP.Text & "].")
             Me.Cursor = Cursors.WaitCursor
@@ -103,14 +104,17 @@ Public Class frmClientList
     Private Sub btnSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSave.Click
         lblStatus.Text = "Saving..."
         clientIpList.saveIpList()
-        '--- v3.0.4 save UDP port
+        '--- v3.0.4 save UDP port; a box that holds no number keeps the saved port
+        If Not IsNumeric(txtPortUDP.Text) Then txtPortUDP.Text = reg.registryRead("Net", "UDPport", 80).ToString
         reg.registryWrite("Net", "UDPport", CInt(txtPortUDP.Text))
         Log.logMsg(MessageType.Normal, "NET: UDP port [" & txtPortUDP.Text & "].")
         lblStatus.Text = ""
     End Sub
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDelete.Click
+        ' The grid row index is used as the list index: an empty list, or the grid's new row,
+        ' has no row to delete.
+        If dgvIP.CurrentRow Is Nothing OrElse dgvIP.CurrentRow.IsNewRow Then Exit Sub
         lblStatus.Text = "Deleting row ..."
-        ' The grid row index is used as the list index, and a current row must exist.
         clientIpList.deleteIpRow(dgvIP.CurrentRow.Index)
         ' The form keeps one CurrencyManager for the list: told of the change, its position does not
         ' stay past the end when the grid binds again.

@@ -201,7 +201,7 @@ Public Class frmConnectSWMx
             ' synchronously on the raising thread.
             For Each handler As [Delegate] In [event].GetInvocationList()
                 'can be called in a trace
-                Dim obj As System.ComponentModel.ISynchronizeInvoke = CType(handler.Target, System.ComponentModel.ISynchronizeInvoke)
+                Dim obj As System.ComponentModel.ISynchronizeInvoke = TryCast(handler.Target, System.ComponentModel.ISynchronizeInvoke)
                 If obj IsNot Nothing AndAlso obj.InvokeRequired Then
                     obj.BeginInvoke(handler, data)
                 Else

@@ -11,6 +11,7 @@ Public Class frmFrequency
     Private MouseDownY As Integer
     Private myEnable As Boolean = False
     Private myBlink As Boolean = False
+    Private myFrequency As Single
 
     Private Sub frmFrequency_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' save coordinates
@@ -66,8 +67,10 @@ Public Class frmFrequency
         ' scale the label font to the form width
         Dim mySize As Single = ClientSize.Width * 0.13
         Dim MyFont As System.Drawing.Font = New System.Drawing.Font("Tahoma", mySize, FontStyle.Bold)
+        Dim oldFont As System.Drawing.Font = lblFrequency.Font
         lblFrequency.Height = MyFont.Height
         lblFrequency.Font = MyFont
+        oldFont.Dispose()
     End Sub
 
     ''' <summary>
@@ -103,9 +106,10 @@ Public Class frmFrequency
 
     Public Property frequency As Single
         Get
-            Return lblFrequency.Text
+            Return myFrequency
         End Get
         Set(ByVal value As Single)
+            myFrequency = value
             ' The value is divided by 100 and shown with one decimal, so 1234567 shows as
             ' "12,345.7" when the current culture groups with commas. The separators follow the
             ' current culture.

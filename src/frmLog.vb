@@ -91,6 +91,7 @@ Public Class frmLog
     Private Sub frmLog_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         saveLog()
         Log.logTitle("Log window closed")
+        RemoveHandler Log.logMsgEvt, AddressOf displayMsg
     End Sub
 
     Public Delegate Sub ChangeTextControlDelegate(newText As String, messageType As Integer)
@@ -169,7 +170,7 @@ Public Class frmLog
         End If
     End Sub
 
-    Private Sub btnClear_Click(sender As System.Object, e As System.EventArgs) Handles btnClear.Click, btnClear.Click
+    Private Sub btnClear_Click(sender As System.Object, e As System.EventArgs) Handles btnClear.Click
         lbHex.Items.Clear()
         Log.logMsg(0, "LOG: Log window cleared.")
     End Sub
@@ -277,6 +278,8 @@ Public Class frmLog
         Dim myBrish As Brush
         Dim myFont As New Font("Lucida Console", 9, FontStyle.Regular)
 
+        ' The background also shows the selection, and clears what was drawn there before.
+        e.DrawBackground()
         ' Index is -1 when the list is empty.
         If e.Index >= 0 Then
             ' Get the Text of item to draw
@@ -295,6 +298,7 @@ Public Class frmLog
 
             e.Graphics.DrawString(text, myFont, myBrish, e.Bounds.X, e.Bounds.Y)
         End If
+        myFont.Dispose()
 
     End Sub
 

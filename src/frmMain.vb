@@ -17,6 +17,7 @@ Public Class frmMain
 
     Private MousePos As Point
     Private IsDraggingForm As Boolean
+    Private handCursor As System.Windows.Forms.Cursor   ' the grab or open hand now in use, made from its resource
 
     Private msg As WMessage             'object sending windows message
     Private hWnd As IntPtr              'handle of window to be sent message
@@ -130,7 +131,10 @@ Public Class frmMain
             Me.MousePos = e.Location
 
             Dim MyMemoryStream As New MemoryStream(My.Resources.Hand_Grab)
-            Me.Cursor = New System.Windows.Forms.Cursor(MyMemoryStream)
+            Dim oldCursor As System.Windows.Forms.Cursor = handCursor
+            handCursor = New System.Windows.Forms.Cursor(MyMemoryStream)
+            Me.Cursor = handCursor
+            If oldCursor IsNot Nothing Then oldCursor.Dispose()
         End If
     End Sub
     Private Sub frmMain_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
@@ -148,7 +152,10 @@ Public Class frmMain
             Me.IsDraggingForm = False
 
             Dim MyMemoryStream As New MemoryStream(My.Resources.Hand_Open)
-            Me.Cursor = New System.Windows.Forms.Cursor(MyMemoryStream)
+            Dim oldCursor As System.Windows.Forms.Cursor = handCursor
+            handCursor = New System.Windows.Forms.Cursor(MyMemoryStream)
+            Me.Cursor = handCursor
+            If oldCursor IsNot Nothing Then oldCursor.Dispose()
         End If
     End Sub
     Private Sub frmMain_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
@@ -346,6 +353,7 @@ Public Class frmMain
                 ' and "1" gives True. A character that cannot be converted leaves the False set
                 ' just above.
                 TFT_mode = Mid(bufString, 2, 1)
+                On Error GoTo 0
             Else
                 Call logMsg(LogMsgERROR, "SWR: SWMx configuration ERROR default to TFT.")
                 TFT_mode = True
@@ -522,9 +530,9 @@ Public Class frmMain
             Exit Sub
         End If
 
-        stream = New StreamWriter(Me.dataLogFileName, True)
         SyncLock (lockFile)
             Try
+                stream = New StreamWriter(Me.dataLogFileName, True)
                 ' A row is the timestamp in the current culture format, then four fields per
                 ' channel. For example: "…;12.5;0.3;15;0.4;0;0;0;0".
                 stream.Write(DateTime.Now)
@@ -533,12 +541,14 @@ Public Class frmMain
                 stream.Write(vbCrLf)
 
                 stream.Close()
-                Me.tmrDataLog.Enabled = True
 
             Catch ex As Exception
                 logMsg(LogMsgERROR, "SWR: ERROR(2) writing DataLog file [" & ex.Message & "].")
             End Try
         End SyncLock
+        ' A row that could not be written is lost, and logging goes on at the next tick.
+        Me.tmrDataLog.Enabled = True
+        If stream Is Nothing Then Exit Sub
         stream.Close()
         stream.Dispose()
     End Sub

@@ -75,7 +75,9 @@ Public Class frmOnAir
         ' Font tracks width: a 215 px form gives 36.55 pt.
         fontSize = CSng(Me.Width * 0.17)
         fontNew = New Font("Tahoma", fontSize, FontStyle.Bold)
+        Dim fontOld As Font = lblOnAir.Font
         lblOnAir.Font = fontNew
+        fontOld.Dispose()
     End Sub
 
     ''' <summary>
@@ -113,8 +115,9 @@ Public Class frmOnAir
 
     Private Sub tmrDelay_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrDelay.Tick
         ' A blink tick may have left the label hidden, so it is stopped and the label forced
-        ' visible.
+        ' visible. The delay runs once: the next airing starts it again from its beginning.
         Me.tmrBlink.Stop()
+        Me.tmrDelay.Stop()
 
         Me.BackColor = Color.LightGray
         Me.lblOnAir.ForeColor = Color.DarkGray

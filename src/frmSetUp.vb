@@ -72,7 +72,7 @@ Public Class frmSetUp
 
                     '// 45R,  2 bytes
                     rxData = New Byte(64) {}
-                    rxData = frmConnectSWMx.sendAndReceiveBuffer(":45", 3)
+                    rxData = frmConnectSWMx.sendAndReceiveBuffer(":45" & Chr(13), 3)
                     Try
                         nudChAScaleAdjust.Value = BitConverter.ToInt16(rxData, 1)
                         Log.logMsg(0, "SET: Read ScaleAdjust chA [" & nudChAScaleAdjust.Value.ToString & "].")
@@ -493,8 +493,8 @@ Public Class frmSetUp
         frmConnectSWMx.sendAck(":37" & rescale & Chr(13)) ' rescale
 
         ' back to Factory default
-        Dim txData() As Byte = BitConverter.GetBytes(5)
-        frmConnectSWMx.sendBuffer(":41", txData) '// 41 = W
+        Dim txData() As Byte = BitConverter.GetBytes(CShort(5))
+        frmConnectSWMx.sendBuffer(":41", txData) '// 41 = W, send 2 bytes
         txData = BitConverter.GetBytes(0)
         frmConnectSWMx.sendBuffer(":43", txData) '// 43 = W, send 4 bytes
 
@@ -548,7 +548,7 @@ Public Class frmSetUp
     Private Sub btnDataLogPath_Click1(sender As System.Object, e As System.EventArgs) Handles btnDataLogPath.Click
         With FolderBrowserDialog1
             .RootFolder = System.Environment.SpecialFolder.Desktop
-            .SelectedPath = txtDebugLogPath.Text    'default dei dati
+            .SelectedPath = txtDataLogPath.Text    'default dei dati
             .Description = "Select the log file directory"
             If .ShowDialog() = DialogResult.OK Then
                 txtDataLogPath.Text = .SelectedPath

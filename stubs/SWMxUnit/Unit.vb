@@ -113,9 +113,9 @@ Module Unit
         Dim text As String
         Dim shown As String
         If code = ":41" Or code = ":43" Then
-            ' fixed length: the binary value may hold 0x0D or 0x00
+            ' fixed length: the binary value may hold 0x0D or 0x00; shown with the byte after it
             text = code
-            shown = Printable(r, 1, If(code = ":41", 5, 7), 4)
+            shown = Printable(r, 1, If(code = ":41", 6, 8), 4)
         Else
             Dim e As Integer = 1
             While e < REPORT_LEN AndAlso r(e) <> 13 AndAlso r(e) <> 0
@@ -123,6 +123,11 @@ Module Unit
             End While
             text = Encoding.UTF8.GetString(r, 1, e - 1)
             shown = text
+            ' a command ends with CR: without it the unit takes nothing
+            If e = REPORT_LEN OrElse r(e) <> 13 Then
+                Say(shown & " (no CR, not taken)")
+                Return
+            End If
         End If
 
         If text = ":12" Then

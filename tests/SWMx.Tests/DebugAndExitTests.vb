@@ -38,6 +38,7 @@ Public Class DebugAndExitTests
         click("btnStartStop")
         click("btnClear")
         Assert.Single(lines())
+        Assert.Single(File.ReadAllLines(Path.Combine(logFolder, DEBUG_LOG_FILENAME)).Where(Function(l) l.Contains("LOG: Log window cleared.")))
 
         click("chbMsgVerbose")
         click("btnTestCmd")
@@ -54,6 +55,13 @@ Public Class DebugAndExitTests
         click("chbTopMost")
         Assert.True(OnUi(Function() My.Forms.frmLog.TopMost))
         OnUi(Sub() My.Forms.frmTestCommand.Close())
+
+        Dim list As ListBox = OnUi(Function() CType(Ctl(My.Forms.frmLog, "lbHex"), ListBox))
+        OnUi(Sub()
+                 My.Forms.frmLog.Close()
+                 Log.logMsg(0, "after the window closed")
+             End Sub)
+        Assert.DoesNotContain(OnUi(Function() list.Items.Cast(Of String).ToArray()), Function(l) l.Contains("after the window closed"))
     End Sub
 
     <Fact>
@@ -102,6 +110,8 @@ Public Class DebugAndExitTests
         Typed("A 0 0")
         Assert.True(WaitFor(Function() OnUi(Function() My.Forms.frmOnAir.BackColor) = Color.LightGray))
         Assert.True(OnUi(Function() label.Visible))
+        ' The delay has run out: the next airing starts it again from its beginning.
+        Assert.False(OnUi(Function() My.Forms.frmOnAir.tmrDelay.Enabled))
     End Sub
 
     <Fact>

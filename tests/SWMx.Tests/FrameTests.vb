@@ -61,6 +61,20 @@ Public Class FrameTests
         Return buffer
     End Function
 
+    Private Class Listener
+        Public status As String
+        Public Sub connectionLost(ByVal sender As Object, ByVal myStatusStr As String)
+            status = myStatusStr
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub Raise_runs_the_handler_of_an_object_that_is_no_control_at_once()
+        Dim listener As New Listener
+        frmConnectSWMx.Raise(New frmConnectSWMx.connectionLostEventHandler(AddressOf listener.connectionLost), {Nothing, "Off Line"})
+        Assert.Equal("Off Line", listener.status)
+    End Sub
+
     <Fact>
     Public Sub readMeter_drops_the_last_SWR_digit_caps_it_at_5_and_shows_0_as_1()
         Assert.Equal(1.5!, dataRead.readMeter(frame(159, 0, 0), chA_idx).swrValue)

@@ -41,6 +41,20 @@ Public Class LogAlarmTests
     End Sub
 
     <Fact>
+    Public Sub Log_goes_on_after_a_row_that_could_not_be_written()
+        StartUnit()
+        StartProgram()
+        Typed("A 100 4")
+        OnUi(Sub() My.Forms.frmMain.btnDataLog.PerformClick())
+        Assert.True(WaitFor(Function() rows().Length >= 2))
+        OnUi(Sub() Directory.Delete(folder, True))
+        Thread.Sleep(300)
+        Directory.CreateDirectory(folder)
+        Assert.True(WaitFor(Function() rows().Length >= 2))
+        Assert.Equal("Collecting Data", OnUi(Function() My.Forms.frmMain.tssOnLine.Text))
+    End Sub
+
+    <Fact>
     Public Sub DataPwrZero_leaves_out_rows_without_power_and_logs_again_when_it_comes()
         reg.registryWrite("Main", "DataPwrZero", True)
         StartUnit()

@@ -98,7 +98,17 @@ Public Class NetTests
         openClientList()
         Assert.Equal(2, OnUi(Function() CType(Ctl(My.Forms.frmClientList, "dgvIP"), DataGridView).Rows.Count))
         Assert.Equal("radio 127.0.0.1:7001 True", cell(1, 0) & " " & cell(1, 1) & " " & cell(1, 2))
-        OnUi(Sub() My.Forms.frmClientList.Close())
+
+        ' Delete with no row left does nothing, and a port that is no number keeps the saved one.
+        OnUi(Sub()
+                 For i As Integer = 1 To 3
+                     CType(Ctl(My.Forms.frmClientList, "btnDelete"), Button).PerformClick()
+                 Next
+                 Ctl(My.Forms.frmClientList, "txtPortUDP").Text = "none"
+                 My.Forms.frmClientList.Close()
+             End Sub)
+        Assert.Equal(0, CInt(reg.registryRead("Net", "IPnr", 1)))
+        Assert.Equal(5000, CInt(reg.registryRead("Net", "UDPport", 0)))
     End Sub
 
     <Fact>

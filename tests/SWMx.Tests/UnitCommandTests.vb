@@ -124,8 +124,8 @@ Public Class UnitCommandTests
                  setUp.btnChAScaleAdjust.PerformClick()
              End Sub)
         Assert.Equal({5D, 50D}, OnUi(Function() {setUp.nudDelay1.Value, setUp.nudDelay2.Value}))
-        Assert.True(UnitGot(":41<07><00>"))
-        Assert.True(UnitGot(":43<18><FC><FF><FF>"))
+        Assert.True(UnitGot(":41<07><00><0D>"))
+        Assert.True(UnitGot(":43<18><FC><FF><FF><0D>"))
         Assert.True(UnitGot(":4400120"))
 
         OnUi(Sub() setUp.btnExit.PerformClick())
@@ -189,7 +189,7 @@ Public Class UnitCommandTests
 
         For Each command As String In {":2300010", ":2400100", ":2000025", ":2900035", ":2100300", ":2500750", ":2600900",
                                        ":3800000", ":2200300", ":2700750", ":2800900", ":3900000", ":371414",
-                                       ":41<05><00>", ":43<00><00><00><00>", ":90"}
+                                       ":41<05><00><0D>", ":43<00><00><00><00><0D>", ":90"}
             Assert.True(UnitGot(command), command)
         Next
         OnUi(Sub() My.Forms.frmSetUp.btnExit.PerformClick())
