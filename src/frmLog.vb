@@ -276,7 +276,8 @@ Public Class frmLog
     Private Sub lbHex_DrawItem(sender As Object, e As System.Windows.Forms.DrawItemEventArgs) Handles lbHex.DrawItem
 
         Dim myBrish As Brush
-        Dim myFont As New Font("Lucida Console", 9, FontStyle.Regular)
+        ' The list's own font (Lucida Console 9), so no font is made for each item.
+        Dim myFont As Font = e.Font
 
         ' The background also shows the selection, and clears what was drawn there before.
         e.DrawBackground()
@@ -298,7 +299,6 @@ Public Class frmLog
 
             e.Graphics.DrawString(text, myFont, myBrish, e.Bounds.X, e.Bounds.Y)
         End If
-        myFont.Dispose()
 
     End Sub
 
