@@ -283,33 +283,33 @@ Public Class Panel1Meter
         ' Channel 0 and channel 1 use different scale commands. Each menu item is followed by
         ' ":11".
         If chNumber = 0 Then
-            frmConnectSWMx.sendAck(":30" & vbCr)
+            frmConnectSWMx.sendAck(CMD_ScalaAutoA)
             frmCommand.pushButton("AutoA")
         Else
-            frmConnectSWMx.sendAck(":33" & vbCr)
+            frmConnectSWMx.sendAck(CMD_ScalaAutoB)
             frmCommand.pushButton("AutoB")
         End If
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub tsmScale1_Click(sender As System.Object, e As System.EventArgs) Handles tsmScale1.Click
         If chNumber = 0 Then
             frmCommand.pushButton("Scala1A")
-            frmConnectSWMx.sendAck(":31" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
             frmCommand.pushButton("Scala1B")
-            frmConnectSWMx.sendAck(":34" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala100B)
         End If
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub tsmScale2_Click(sender As System.Object, e As System.EventArgs) Handles tsmScale2.Click
         If chNumber = 0 Then
             frmCommand.pushButton("Scala2A")
-            frmConnectSWMx.sendAck(":32" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else
             frmCommand.pushButton("Scala2B")
-            frmConnectSWMx.sendAck(":35" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala1KB)
         End If
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub tsmExit_Click(sender As System.Object, e As System.EventArgs) Handles tsmExit.Click
         frmMain.btnExit_Click(Me, e)

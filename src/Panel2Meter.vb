@@ -320,40 +320,40 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
         ' Channel 0 uses codes :30 to :32 and the other channel uses :33 to :35. Every scale
         ' choice is followed by :11.
         If chNumber = 0 Then
-            frmConnectSWMx.sendAck(":30" & vbCr)
+            frmConnectSWMx.sendAck(CMD_ScalaAutoA)
             frmCommand.pushButton("AutoA")
         Else
-            frmConnectSWMx.sendAck(":33" & vbCr)
+            frmConnectSWMx.sendAck(CMD_ScalaAutoB)
             frmCommand.pushButton("AutoB")
         End If
 
 
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub tsmScale1_Click(sender As Object, e As EventArgs) Handles tsmScale1.Click
         If chNumber = 0 Then
             frmCommand.pushButton("Scala1A")
-            frmConnectSWMx.sendAck(":31" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
             frmCommand.pushButton("Scala1B")
-            frmConnectSWMx.sendAck(":34" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala100B)
 
         End If
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
 
     End Sub
 
     Private Sub tsmScale2_Click(sender As Object, e As EventArgs) Handles tsmScale2.Click
         If chNumber = 0 Then
             frmCommand.pushButton("Scala2A")
-            frmConnectSWMx.sendAck(":32" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else
             frmCommand.pushButton("Scala2B")
-            frmConnectSWMx.sendAck(":35" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala1KB)
 
         End If
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
 
     End Sub
 

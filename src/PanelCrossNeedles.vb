@@ -190,17 +190,17 @@ Partial Public Class PanelCrossNeedles
         ' Channel 0 sends the A codes and every other channel sends the B codes; ":11" follows in
         ' every case.
         If chNumber = 0 Then
-            frmConnectSWMx.sendAck(":30" & vbCr)
+            frmConnectSWMx.sendAck(CMD_ScalaAutoA)
 
             frmCommand.pushButton("AutoA")
 
         Else
 
-            frmConnectSWMx.sendAck(":33" & vbCr)
+            frmConnectSWMx.sendAck(CMD_ScalaAutoB)
             frmCommand.pushButton("AutoB")
         End If
 
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
 
     End Sub
 
@@ -208,25 +208,25 @@ Partial Public Class PanelCrossNeedles
 
         If chNumber = 0 Then
             frmCommand.pushButton("Scala1A")
-            frmConnectSWMx.sendAck(":31" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
             frmCommand.pushButton("Scala1B")
-            frmConnectSWMx.sendAck(":34" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala100B)
         End If
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub tsmScale2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmScale2.Click
 
         If chNumber = 0 Then
             frmCommand.pushButton("Scala2A")
-            frmConnectSWMx.sendAck(":32" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else
             frmCommand.pushButton("Scala2B")
-            frmConnectSWMx.sendAck(":35" & vbCr)
+            frmConnectSWMx.sendAck(CMD_Scala1KB)
         End If
 
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub tsmExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmExit.Click

@@ -177,13 +177,13 @@ Partial Public Class PanelDigital
         ' Channel 0 gets the A commands; every other channel number gets the B commands. :11
         ' always follows the per-channel command.
         If Me.chNumber = 0 Then
-            frmConnectSWMx.sendAck(":30" & Chr(13))
+            frmConnectSWMx.sendAck(CMD_ScalaAutoA)
             frmCommand.pushButton("AutoA")
         Else
-            frmConnectSWMx.sendAck(":33" & Chr(13))
+            frmConnectSWMx.sendAck(CMD_ScalaAutoB)
             frmCommand.pushButton("AutoB")
         End If
-        frmConnectSWMx.sendCMD(":11" & Chr(13))
+        frmConnectSWMx.sendCMD(CMD_StartData)
 
 
     End Sub
@@ -193,12 +193,12 @@ Partial Public Class PanelDigital
 
         If Me.chNumber = 0 Then
             frmCommand.pushButton("Scala1A")
-            frmConnectSWMx.sendAck(":31" & Chr(13))
+            frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
             frmCommand.pushButton("Scala1B")
-            frmConnectSWMx.sendAck(":34" & Chr(13))
+            frmConnectSWMx.sendAck(CMD_Scala100B)
         End If
-        frmConnectSWMx.sendCMD(":11" & Chr(13))
+        frmConnectSWMx.sendCMD(CMD_StartData)
 
     End Sub
 
@@ -206,12 +206,12 @@ Partial Public Class PanelDigital
 
         If Me.chNumber = 0 Then
             frmCommand.pushButton("Scala2A")
-            frmConnectSWMx.sendAck(":32" & Chr(13))
+            frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else
             frmCommand.pushButton("Scala2B")
-            frmConnectSWMx.sendAck(":35" & Chr(13))
+            frmConnectSWMx.sendAck(CMD_Scala1KB)
         End If
-        frmConnectSWMx.sendCMD(":11" & Chr(13))
+        frmConnectSWMx.sendCMD(CMD_StartData)
 
     End Sub
 

@@ -670,7 +670,7 @@ Public Class SerialHID
                 ' by the one that asked for it, and success is not overwritten in between.
                 SyncLock Me
                     ' OUTPUT
-                    sent = SendOutputReports(CommonFunctions.StrToByteArray(":12" & ChrW(&HD)))
+                    sent = SendOutputReports(CommonFunctions.StrToByteArray(CMD_OneShot))
                     ' INPUT
                     If sent Then
                         comBuffer = ReadInputReports(False)

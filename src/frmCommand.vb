@@ -120,38 +120,38 @@ Public Class frmCommand
     Private Sub btnAuto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAuto.Click
         ' Every mode and range command goes through sendAck and is followed by the same ":11"
         ' through sendCMD. Keep this pair together when adding commands.
-        frmConnectSWMx.sendAck(":00" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_AutoChannel)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub btnPwrA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPwrA.Click
-        frmConnectSWMx.sendAck(":04" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_PWRA)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub btnPwrB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPwrB.Click
-        frmConnectSWMx.sendAck(":05" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_PWRB)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub btnSwrA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSwrA.Click
-        frmConnectSWMx.sendAck(":01" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_SWRA)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub btnSwrB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSwrB.Click
-        frmConnectSWMx.sendAck(":02" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_SWRB)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub btnAB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAB.Click
-        frmConnectSWMx.sendAck(":03" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_AB)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub btnScale_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScale.Click
-        frmConnectSWMx.sendAck(":06" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_ScaleMode)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
 
@@ -160,39 +160,39 @@ Public Class frmCommand
     ''' For example, Scale2 on B sends ":35".
     ''' </summary>
     Private Sub rbScaleA1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbScaleA1.Click
-        frmConnectSWMx.sendAck(":31" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_Scala100A)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub rbScaleA2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbScaleA2.Click
-        frmConnectSWMx.sendAck(":32" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_Scala1KA)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub rbScaleAauto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbScaleAauto.Click
-        frmConnectSWMx.sendAck(":30" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_ScalaAutoA)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub rbScaleB1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbScaleB1.Click
-        frmConnectSWMx.sendAck(":34" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_Scala100B)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub rbScaleB2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbScaleB2.Click
-        frmConnectSWMx.sendAck(":35" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_Scala1KB)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub rbScaleBAuto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbScaleBAuto.Click
-        frmConnectSWMx.sendAck(":33" & vbCr)
-        frmConnectSWMx.sendCMD(":11" & vbCr)
+        frmConnectSWMx.sendAck(CMD_ScalaAutoB)
+        frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
 
     Private Sub btnLCDoff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLCDoff.Click
         Select Case unitType
             Case UnitTypeDef.USB_SWM6_2MB, UnitTypeDef.USB_SWM6_512KB
-                frmConnectSWMx.sendCMD(":36-" & vbCr)
+                frmConnectSWMx.sendCMD(CMD_LCDminus)
             Case UnitTypeDef.GoLiath
-                frmConnectSWMx.sendCMD(":36-" & vbCr)
+                frmConnectSWMx.sendCMD(CMD_LCDminus)
             Case Else
                 'Old Style (for SWM6 and SWR600)
-                frmConnectSWMx.sendCMD(":911" & vbCr)
+                frmConnectSWMx.sendCMD(CMD_LCD_OFF)
         End Select
     End Sub
     ''' <summary>
@@ -202,12 +202,12 @@ Public Class frmCommand
     Private Sub btnLCDon_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLCDon.Click
         Select Case unitType
             Case UnitTypeDef.USB_SWM6_2MB, UnitTypeDef.USB_SWM6_512KB 'COM and USB Firmware
-                frmConnectSWMx.sendCMD(":36+" & vbCr)
+                frmConnectSWMx.sendCMD(CMD_LCDplus)
             Case UnitTypeDef.GoLiath
-                frmConnectSWMx.sendCMD(":36+" & vbCr)
+                frmConnectSWMx.sendCMD(CMD_LCDplus)
             Case Else
                 'Old Style (for SWM6 and SWR600)
-                frmConnectSWMx.sendCMD(":910" & vbCr)
+                frmConnectSWMx.sendCMD(CMD_LCD_ON)
         End Select
 
     End Sub

@@ -67,7 +67,7 @@ Public Class frmConnectSWMx
                 lblMessage.Text = "SWMx unit found."
                 ' The result of sendAck is ignored, so the unit is set online even when no ACK
                 ' arrives.
-                sendAck(":95" & vbCr)
+                sendAck(CMD_TAKECONTROL)
                 tmrVisible.Enabled = True
                 setOnLine()
             Else
@@ -105,7 +105,7 @@ Public Class frmConnectSWMx
                 '
                 '
                 'now check the board
-                tempStr = sendAndReceive(":99" & vbCr)
+                tempStr = sendAndReceive(CMD_ID)
                 '
                 For idx = 0 To CommonSWMx.unitID.Length - 1
                     ' The match is case-insensitive, and the first matching unitID entry wins, so
@@ -118,7 +118,7 @@ Public Class frmConnectSWMx
                         myStatus = 2
                         '
                         '
-                        sendCMD(":910" & vbCr)
+                        sendCMD(CMD_LCD_ON)
                         Return True
                     End If
                 Next
@@ -241,7 +241,7 @@ Public Class frmConnectSWMx
         ' run while the port is still open.
         comm.pauseRX()
         '
-        sendAck(":96" & vbCr)
+        sendAck(CMD_EXITCONTROL)
         comm.ClosePort()
         myStatus = 0
         Log.logMsg(0, "CON: connection on port [" & portName & "] closed.")

@@ -33,7 +33,7 @@ Public Class frmMain
 
         If (frmConnectSWMx.status = C_StatusOnline) And (registryRead("Main", "ExitAndSwitchOff", False)) Then
             logMsg(LogMsgINFO, "SWR: Switch OFF SWMx unit.")
-            frmConnectSWMx.sendCMD(":911" & vbCr)
+            frmConnectSWMx.sendCMD(CMD_LCD_OFF)
         End If
         ' Offline there is no polling to stop, and no unit to release.
         If frmConnectSWMx.status = C_StatusOnline Then Call disconnect()
@@ -178,7 +178,7 @@ Public Class frmMain
         ' With the poweroff argument, this sends the same command that FormClosing logs as
         ' switching the unit off, and then quits.
         If Me.flagPowerOff And frmConnectSWMx.status = C_StatusOnline Then
-            frmConnectSWMx.sendCMD(":911" & vbCr)
+            frmConnectSWMx.sendCMD(CMD_LCD_OFF)
             Me.Close()
         End If
     End Sub
@@ -338,14 +338,14 @@ Public Class frmMain
             ' restarted here; callers call startContinuosRxData afterwards.
             frmConnectSWMx.stopContinuosRxData()
 
-            bufString = frmConnectSWMx.sendAndReceive(":16" & vbCr)
+            bufString = frmConnectSWMx.sendAndReceive(CMD_Config)
             If bufString <> "" Then
                 dataRead.readBridgeConfig(bufString)
             Else
                 Call logMsg(LogMsgERROR, "SWR: SWMx unit ERROR reading configuration.")
             End If
 
-            bufString = frmConnectSWMx.sendAndReceive(":93" & vbCr)
+            bufString = frmConnectSWMx.sendAndReceive(CMD_GET_CONFIG)
             If bufString <> "" Then
                 TFT_mode = False
                 On Error Resume Next
@@ -359,7 +359,7 @@ Public Class frmMain
                 TFT_mode = True
             End If
 
-            bufString = frmConnectSWMx.sendAndReceive(":17" & vbCr)
+            bufString = frmConnectSWMx.sendAndReceive(CMD_RxScaleMultiplier)
             If bufString <> "" Then
                 Call dataRead.readScaleMultiplier(bufString)
             Else
@@ -367,7 +367,7 @@ Public Class frmMain
             End If
 
             If unitType = T_TYPE_AM Then
-                bufString = frmConnectSWMx.sendAndReceive(":47" & vbCr)
+                bufString = frmConnectSWMx.sendAndReceive(CMD_GetBridgeType)
                 Call dataRead.readBridgeType(bufString)
             End If
         Else

@@ -48,7 +48,7 @@ Public Class frmSetUp
                     Dim rxData(64) As Byte
                     ' The reply value starts at byte 1, so byte 0 is skipped. ToInt16 uses machine
                     ' byte order, which is little-endian on x86.
-                    rxData = frmConnectSWMx.sendAndReceiveBuffer(":40" & Chr(13), 3)
+                    rxData = frmConnectSWMx.sendAndReceiveBuffer(CMD_GetFreqAdjust, 3)
                     ' A short reply, or a value outside the control's Minimum/Maximum, throws
                     ' here. The control then keeps its designer value.
                     Try
@@ -60,7 +60,7 @@ Public Class frmSetUp
 
                     '// 42 = R, rx4bytes long integer
                     rxData = New Byte(64) {}
-                    rxData = frmConnectSWMx.sendAndReceiveBuffer(":42" & Chr(13), 5)
+                    rxData = frmConnectSWMx.sendAndReceiveBuffer(CMD_GetFreqOffset, 5)
                     Try
                         ' Bytes 1 to 4 of the reply are read as an Int32. The control accepts
                         ' -1,000,000 to 1,000,000.
@@ -72,7 +72,7 @@ Public Class frmSetUp
 
                     '// 45R,  2 bytes
                     rxData = New Byte(64) {}
-                    rxData = frmConnectSWMx.sendAndReceiveBuffer(":45" & Chr(13), 3)
+                    rxData = frmConnectSWMx.sendAndReceiveBuffer(CMD_GetScaleAdjustA & Chr(13), 3)
                     Try
                         nudChAScaleAdjust.Value = BitConverter.ToInt16(rxData, 1)
                         Log.logMsg(0, "SET: Read ScaleAdjust chA [" & nudChAScaleAdjust.Value.ToString & "].")
@@ -272,22 +272,22 @@ Public Class frmSetUp
             dataRead.meterConfig.wDelay1 = nudDelay1.Value
             ' The value is sent as five zero-padded digits. For example, 30 becomes ":2300030"
             ' followed by CR.
-            sendIfOnLineAck(":23" & Format(dataRead.meterConfig.wDelay1, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetDelay1 & Format(dataRead.meterConfig.wDelay1, "00000") & Chr(13))
             ReBootRequired = True
         End If
         If Me.nudDelay2.Value <> dataRead.meterConfig.wDelay2 Then
             dataRead.meterConfig.wDelay2 = nudDelay2.Value
-            sendIfOnLineAck(":24" & Format(dataRead.meterConfig.wDelay2, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetDelay2 & Format(dataRead.meterConfig.wDelay2, "00000") & Chr(13))
             ReBootRequired = True
         End If
         If nudnFwdMin.Value <> dataRead.meterConfig.nFwdMin Then
             dataRead.meterConfig.nFwdMin = nudnFwdMin.Value
-            sendIfOnLineAck(":20" & Format(dataRead.meterConfig.nFwdMin, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetnFwdMin & Format(dataRead.meterConfig.nFwdMin, "00000") & Chr(13))
             ReBootRequired = True
         End If
         If nudScaleDelay.Value <> dataRead.meterConfig.scalaDelay Then
             dataRead.meterConfig.scalaDelay = nudScaleDelay.Value
-            sendIfOnLineAck(":29" & Format(dataRead.meterConfig.scalaDelay, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleDelay & Format(dataRead.meterConfig.scalaDelay, "00000") & Chr(13))
             ReBootRequired = True
         End If
 
@@ -314,19 +314,19 @@ Public Class frmSetUp
         reg.registryWrite("ChA", "OnTop", PanelSetUpChannel0.cbOnTop.Checked)
         If Me.PanelSetUpChannel0.nudMaxSwr.Value <> dataRead.channelConfig(0).maxSWR Then
             dataRead.channelConfig(0).maxSWR = PanelSetUpChannel0.nudMaxSwr.Value
-            sendIfOnLineAck(":21" & Format(dataRead.channelConfig(0).maxSWR, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, "00000") & Chr(13))
             ReBootRequired = True
         End If
         If Me.PanelSetUpChannel0.nudScaleMin.Value <> dataRead.channelConfig(0).wScalaMin Then
             dataRead.channelConfig(0).wScalaMin = PanelSetUpChannel0.nudScaleMin.Value
             ' The scale minimum is sent times ten. For example, 5 becomes "00050".
-            sendIfOnLineAck(":25" & Format(dataRead.channelConfig(0).wScalaMin * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, "00000") & Chr(13))
             ReBootRequired = True
         End If
 
         If Me.PanelSetUpChannel0.nudScaleMax.Value <> dataRead.channelConfig(0).wScalaMax Then
             dataRead.channelConfig(0).wScalaMax = PanelSetUpChannel0.nudScaleMax.Value
-            sendIfOnLineAck(":26" & Format(dataRead.channelConfig(0).wScalaMax * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, "00000") & Chr(13))
             ReBootRequired = True
         End If
 
@@ -340,13 +340,13 @@ Public Class frmSetUp
             dataRead.channelConfig(0).bridgeType = PanelSetUpChannel0.comboSwrBridge.SelectedIndex
             ' The command carries both bridge indices back to back. With ChA 1 and ChB 0 it is
             ' ":4610". Channel B's current value must already be in dataRead.
-            sendIfOnLineAck(":46" & dataRead.channelConfig(0).bridgeType & dataRead.channelConfig(1).bridgeType & Chr(13))
+            sendIfOnLineAck(CMD_SetBridgeType & dataRead.channelConfig(0).bridgeType & dataRead.channelConfig(1).bridgeType & Chr(13))
             reg.registryWrite("ChA", "BridgeType", dataRead.channelConfig(0).bridgeType)
             ReBootRequired = True
         End If
         ' This is sent on every save, whether the box changed or not, so ReBootRequired is always
         ' True from here on.
-        sendIfOnLineAck(":38" & Format(dataRead.channelConfig(0).scalaExp, "00000") & Chr(13))
+        sendIfOnLineAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, "00000") & Chr(13))
         ReBootRequired = True
 
         reg.registryWrite("ChA", "Meter", PanelSetUpChannel0.comboGui.SelectedIndex)
@@ -361,17 +361,17 @@ Public Class frmSetUp
         'Globals updates
         If (Me.PanelSetUpChannel1.nudMaxSwr.Value <> dataRead.channelConfig(1).maxSWR) Then
             dataRead.channelConfig(1).maxSWR = PanelSetUpChannel1.nudMaxSwr.Value
-            sendIfOnLineAck(":22" & Format(dataRead.channelConfig(1).maxSWR, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, "00000") & Chr(13))
             ReBootRequired = True
         End If
         If Me.PanelSetUpChannel1.nudScaleMin.Value <> dataRead.channelConfig(1).wScalaMin Then
             dataRead.channelConfig(1).wScalaMin = PanelSetUpChannel1.nudScaleMin.Value
-            sendIfOnLineAck(":27" & Format(dataRead.channelConfig(1).wScalaMin * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, "00000") & Chr(13))
             ReBootRequired = True
         End If
         If Me.PanelSetUpChannel1.nudScaleMax.Value <> dataRead.channelConfig(1).wScalaMax Then
             dataRead.channelConfig(1).wScalaMax = PanelSetUpChannel1.nudScaleMax.Value
-            sendIfOnLineAck(":28" & Format(dataRead.channelConfig(1).wScalaMax * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, "00000") & Chr(13))
             ReBootRequired = True
         End If
         If PanelSetUpChannel1.cbExpandBar.Checked = True Then
@@ -382,12 +382,12 @@ Public Class frmSetUp
 
         If (Me.PanelSetUpChannel1.comboSwrBridge.SelectedIndex <> dataRead.channelConfig(1).bridgeType) Then
             dataRead.channelConfig(1).bridgeType = PanelSetUpChannel1.comboSwrBridge.SelectedIndex
-            sendIfOnLineAck(":46" & dataRead.channelConfig(0).bridgeType & dataRead.channelConfig(1).bridgeType & Chr(13))
+            sendIfOnLineAck(CMD_SetBridgeType & dataRead.channelConfig(0).bridgeType & dataRead.channelConfig(1).bridgeType & Chr(13))
             reg.registryWrite("ChB", "BridgeType", dataRead.channelConfig(1).bridgeType)
             ReBootRequired = True
         End If
 
-        sendIfOnLineAck(":39" & Format(dataRead.channelConfig(1).scalaExp, "00000") & Chr(13))
+        sendIfOnLineAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, "00000") & Chr(13))
         ReBootRequired = True
 
         reg.registryWrite("ChB", "Meter", PanelSetUpChannel1.comboGui.SelectedIndex)
@@ -404,7 +404,7 @@ Public Class frmSetUp
             s = s & numeroScala(PanelSetUpChannel0.comboScaleMult2.Text)
             s = s & numeroScala(PanelSetUpChannel1.comboScaleMult1.Text)
             s = s & numeroScala(PanelSetUpChannel1.comboScaleMult2.Text)
-            sendIfOnLineAck(":37" & s & Chr(13))
+            sendIfOnLineAck(CMD_TxScaleMultiplier & s & Chr(13))
             ReBootRequired = True
         End If
 
@@ -443,7 +443,7 @@ Public Class frmSetUp
         Dim chBCommand As String = Me.PanelSetUpChannel1.tbChannelDesc.Text & "               "
         chBCommand = Mid(chBCommand, 1, 15)
 
-        Return ":51" & chACommand & chBCommand & Chr(13)
+        Return CMD_SetChannelDescr & chACommand & chBCommand & Chr(13)
     End Function
 
     ''' <summary>
@@ -453,55 +453,55 @@ Public Class frmSetUp
         If (frmConnectSWMx.status <> 2) Then Exit Sub
         dataRead.meterConfig.setDefault()
         '
-        frmConnectSWMx.sendAck(":23" & Format(dataRead.meterConfig.wDelay1, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(":24" & Format(dataRead.meterConfig.wDelay2, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(":20" & Format(dataRead.meterConfig.nFwdMin, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(":29" & Format(dataRead.meterConfig.scalaDelay, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetDelay1 & Format(dataRead.meterConfig.wDelay1, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetDelay2 & Format(dataRead.meterConfig.wDelay2, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetnFwdMin & Format(dataRead.meterConfig.nFwdMin, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleDelay & Format(dataRead.meterConfig.scalaDelay, "00000") & Chr(13))
 
         '
         dataRead.channelConfig(0).setDefault()
         '
-        frmConnectSWMx.sendAck(":21" & Format(dataRead.channelConfig(0).maxSWR, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(":25" & Format(dataRead.channelConfig(0).wScalaMin * 10, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(":26" & Format(dataRead.channelConfig(0).wScalaMax * 10, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, "00000") & Chr(13))
         '
         If PanelSetUpChannel0.cbExpandBar.Checked = True Then
             dataRead.channelConfig(0).scalaExp = 512
         Else
             dataRead.channelConfig(0).scalaExp = 0
         End If
-        frmConnectSWMx.sendAck(":38" & Format(dataRead.channelConfig(0).scalaExp, "00000") & Chr(13)) ' channel A
-        frmConnectSWMx.sendCMD(":4400100" & Chr(13)) ' bridge type
+        frmConnectSWMx.sendAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, "00000") & Chr(13)) ' channel A
+        frmConnectSWMx.sendCMD(CMD_SetScaleAdjustA & "00100" & Chr(13)) ' ChA scale adjust
         '
         dataRead.channelConfig(1).setDefault()
         ' 
-        frmConnectSWMx.sendAck(":22" & Format(dataRead.channelConfig(1).maxSWR, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(":27" & Format(dataRead.channelConfig(1).wScalaMin * 10, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(":28" & Format(dataRead.channelConfig(1).wScalaMax * 10, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, "00000") & Chr(13))
         '
         If PanelSetUpChannel1.cbExpandBar.Checked = True Then
             dataRead.channelConfig(1).scalaExp = 512
         Else
             dataRead.channelConfig(1).scalaExp = 0
         End If
-        frmConnectSWMx.sendAck(":39" & Format(dataRead.channelConfig(1).scalaExp, "00000") & Chr(13)) ' channel B
+        frmConnectSWMx.sendAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, "00000") & Chr(13)) ' channel B
         '
         Dim rescale As String = dataRead.channelConfig(0).scala1.ToString
         rescale = rescale & dataRead.channelConfig(0).scala2.ToString
         rescale = rescale & dataRead.channelConfig(1).scala1.ToString
         rescale = rescale & dataRead.channelConfig(1).scala2.ToString
-        frmConnectSWMx.sendAck(":37" & rescale & Chr(13)) ' rescale
+        frmConnectSWMx.sendAck(CMD_TxScaleMultiplier & rescale & Chr(13)) ' rescale
 
         ' back to Factory default
         Dim txData() As Byte = BitConverter.GetBytes(CShort(5))
-        frmConnectSWMx.sendBuffer(":41", txData) '// 41 = W, send 2 bytes
+        frmConnectSWMx.sendBuffer(CMD_SetFreqAdjust, txData) '// 41 = W, send 2 bytes
         txData = BitConverter.GetBytes(0)
-        frmConnectSWMx.sendBuffer(":43", txData) '// 43 = W, send 4 bytes
+        frmConnectSWMx.sendBuffer(CMD_SetFreqOffset, txData) '// 43 = W, send 4 bytes
 
         Log.logMsg(0, "SET: SWMx initialized to factory default.")
 
         ' The reset is sent last, so every write above has already reached the unit.
-        frmConnectSWMx.sendCMD(":90" & Chr(13)) 'reset to restart 
+        frmConnectSWMx.sendCMD(CMD_RESET_PIC) 'reset to restart 
         Log.logMsg(0, "SET: send reset to SWMx.")
     End Sub
 
@@ -652,13 +652,13 @@ Public Class frmSetUp
         Dim newFreqAdjust As Int16 = CShort(nudFreqAdjust.Value)
         Dim txData() As Byte = BitConverter.GetBytes(newFreqAdjust)
         Log.logMsg(0, "SET: Update FreqAdjust [" & newFreqAdjust.ToString & "].")
-        frmConnectSWMx.sendBuffer(":41", txData)
+        frmConnectSWMx.sendBuffer(CMD_SetFreqAdjust, txData)
 
         '43 = W, send 4 bytes
         Dim newFreqOffset As Integer = CInt(nudFreqOffset.Value)
         txData = BitConverter.GetBytes(newFreqOffset)
         Log.logMsg(0, "SET: Update FreqOffset [" & newFreqOffset.ToString & "].")
-        frmConnectSWMx.sendBuffer(":43", txData)
+        frmConnectSWMx.sendBuffer(CMD_SetFreqOffset, txData)
     End Sub
 
     Private Sub tbpAdvanced_Click(sender As System.Object, e As System.EventArgs) Handles tbpAdvanced.Click
@@ -670,7 +670,7 @@ Public Class frmSetUp
         If (frmConnectSWMx.status = 2) Then
             ' The maximum of 99999 still fits five digits. For example, 1000 is sent as ":4401000"
             ' followed by CR.
-            frmConnectSWMx.sendCMD(":44" & Format(nudChAScaleAdjust.Value, "00000") & Chr(13))
+            frmConnectSWMx.sendCMD(CMD_SetScaleAdjustA & Format(nudChAScaleAdjust.Value, "00000") & Chr(13))
         End If
     End Sub
 End Class
