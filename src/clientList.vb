@@ -12,7 +12,7 @@ Public Class clientList
         myIpFlag = False
     End Sub
     Public Function readIpList() As List(Of RowIP)
-        Log.logMsg(0, "NET: create client list.")
+        Log.logMsg(MessageType.Normal, "NET: create client list.")
         ' With no stored count, the default of 1 gives a single row, built from the default string
         ' as a disabled localhost entry.
         Dim nr As Short = reg.registryRead("Net", "IPnr", 1)
@@ -20,7 +20,7 @@ Public Class clientList
         Dim str As String
         For i As Short = 0 To nr - 1
             str = reg.registryRead("Net", "IP" & i.ToString, "{localhost}{127.0.0.1}{False}")
-            Log.logMsg(0, "NET: IP" & i.ToString & " [" & str & "].")
+            Log.logMsg(MessageType.Normal, "NET: IP" & i.ToString & " [" & str & "].")
             myListIP.Add(New RowIP(str))
         Next
 
@@ -44,7 +44,7 @@ Public Class clientList
             str = myListIP.Item(i).toList
 
             reg.registryWrite("Net", "IP" & i.ToString, str)
-            Log.logMsg(0, "NET: IP" & i.ToString & " [" & str & "].")
+            Log.logMsg(MessageType.Normal, "NET: IP" & i.ToString & " [" & str & "].")
         Next
 
         ' The count is written only after all entries are stored.
@@ -58,10 +58,10 @@ Public Class clientList
 
         ' New rows start disabled, so refreshIpStatus skips them until they are enabled.
         myListIP.Add(New RowIP(name, "0.0.0.0", False))
-        Log.logMsg(0, "NET: add new row [" & name & "].")
+        Log.logMsg(MessageType.Normal, "NET: add new row [" & name & "].")
     End Sub
     Public Sub deleteIpRow(ByVal index As Short)
-        Log.logMsg(0, "NET: delete row IP" & index.ToString & " [" & myListIP.Item(index).Name & "].")
+        Log.logMsg(MessageType.Normal, "NET: delete row IP" & index.ToString & " [" & myListIP.Item(index).Name & "].")
         myListIP.Remove(myListIP.Item(index))
     End Sub
     Public Function readIpRow(ByVal index As Short) As RowIP
@@ -70,7 +70,7 @@ Public Class clientList
 
 
     Public Sub refreshIpStatus(ByVal defaultUDPport As String)
-        Log.logMsg(0, "SWR: refresh DNS status, default UDP port [" + defaultUDPport + "].")
+        Log.logMsg(MessageType.Normal, "SWR: refresh DNS status, default UDP port [" + defaultUDPport + "].")
         Dim ip, s As String
         Dim separator(1) As Char
         separator(0) = ":"
@@ -98,9 +98,9 @@ Public Class clientList
 
                         row.Resolved = s
                         row.Status = "ok"
-                        Log.logMsg(0, "SWR: DNS resolved [" & row.Name & "][" & row.IP & ":" & row.Port & "].")
+                        Log.logMsg(MessageType.Normal, "SWR: DNS resolved [" & row.Name & "][" & row.IP & ":" & row.Port & "].")
                     Catch ex As Exception
-                        Log.logMsg(0, "SWR: NOT resolved [" & row.Name & "][" & row.IP & ":" & row.Port & "] [" & ex.Message & "].")
+                        Log.logMsg(MessageType.Normal, "SWR: NOT resolved [" & row.Name & "][" & row.IP & ":" & row.Port & "] [" & ex.Message & "].")
                         ' On failure the status holds the exception message, and the port and
                         ' resolved address are cleared.
                         row.Status = ex.Message

@@ -35,7 +35,7 @@ Public Class frmConnectSWMx
 
         ProgressBar1.Visible = False
         _bridge = reg.registryRead("Main", "Bridge", "NONE")
-        Log.logMsg(0, "CON: loading drive: [" & _usbDriver & "].")
+        Log.logMsg(MessageType.Normal, "CON: loading drive: [" & _usbDriver & "].")
         '
 
         comm = New SerialHID
@@ -100,7 +100,7 @@ Public Class frmConnectSWMx
             If comm.FindTheHid() Then
                 'board is connected this purf
                 portName = "HID"
-                Log.logMsg(0, "CON: read ID msg on port [" & portName & "].")
+                Log.logMsg(MessageType.Normal, "CON: read ID msg on port [" & portName & "].")
                 System.Threading.Thread.Sleep(250)
                 '
                 '
@@ -114,7 +114,7 @@ Public Class frmConnectSWMx
                         'which firmware version myself?
                         CommonSWMx.versionFW = Mid(tempStr, 19, 5)
                         CommonSWMx.unitType = idx
-                        Log.logMsg(0, "CON: board [" & Mid(tempStr, 8, 10) & "][" & CommonSWMx.versionFW & "] FOUND on port [" & portName & "].")
+                        Log.logMsg(MessageType.Normal, "CON: board [" & Mid(tempStr, 8, 10) & "][" & CommonSWMx.versionFW & "] FOUND on port [" & portName & "].")
                         myStatus = 2
                         '
                         '
@@ -123,19 +123,19 @@ Public Class frmConnectSWMx
                     End If
                 Next
                 'board not recognized, leave and choose another port
-                Log.logMsg(3, "CON: board not recognized, got [" & tempStr & "].")
+                Log.logMsg(MessageType.Warning, "CON: board not recognized, got [" & tempStr & "].")
                 ' A board that is not recognised resets unitType to 0 and leaves the unit offline.
                 CommonSWMx.unitType = 0
                 myStatus = 0
                 Return False
             Else
-                Log.logMsg(3, "CON: *** NO board FOUND ***.")
+                Log.logMsg(MessageType.Warning, "CON: *** NO board FOUND ***.")
                 myStatus = 0
                 Return False
             End If
         Catch ex As Exception
             myStatus = 0
-            Log.logMsg(0, "CON: testHid exception [" & ex.Message & "].")
+            Log.logMsg(MessageType.Normal, "CON: testHid exception [" & ex.Message & "].")
             myStatus = 0
             Return False
         End Try
@@ -163,7 +163,7 @@ Public Class frmConnectSWMx
                 '
             Case Else
                 'not recognized record, ignore everything
-                Log.logMsg(4, "CON: Wrong record type [" & bufferRX(1).ToString & "].")
+                Log.logMsg(MessageType.Error, "CON: Wrong record type [" & bufferRX(1).ToString & "].")
         End Select
     End Sub
 
@@ -220,12 +220,12 @@ Public Class frmConnectSWMx
     Private Sub setOffLine()
         'change state to OFF_LINE
         myStatus = 0
-        Log.logMsg(0, "CON: set status offline.")
+        Log.logMsg(MessageType.Normal, "CON: set status offline.")
     End Sub
 
     Private Sub setOnLine()
         'change state to ON_LINE
-        Log.logMsg(0, "CON: set status online.")
+        Log.logMsg(MessageType.Normal, "CON: set status online.")
         myStatus = 2
     End Sub
 
@@ -244,7 +244,7 @@ Public Class frmConnectSWMx
         sendAck(CMD_EXITCONTROL)
         comm.ClosePort()
         myStatus = 0
-        Log.logMsg(0, "CON: connection on port [" & portName & "] closed.")
+        Log.logMsg(MessageType.Normal, "CON: connection on port [" & portName & "] closed.")
 
     End Sub
 #End Region
@@ -256,7 +256,7 @@ Public Class frmConnectSWMx
         Dim cnt As Integer
         Dim receive As String = ""
         '
-        Log.logMsg(2, "CON: SendACK [" & msg & "].")
+        Log.logMsg(MessageType.Outgoing, "CON: SendACK [" & msg & "].")
         '
         For cnt = 1 To 3                                'do 3 attempts in delivering and receive
             ' The lock keeps the polling's exchange (SerialHID.OnDataCollect) out of this one.
@@ -271,7 +271,7 @@ Public Class frmConnectSWMx
             End SyncLock
 
             'didn't got the ACK, then recycle in the serial link and try again
-            Log.logMsg(3, "CON: SendACK retry [" & cnt.ToString & "].")
+            Log.logMsg(MessageType.Warning, "CON: SendACK retry [" & cnt.ToString & "].")
             comm.purgeBuffer(PURGE_RX)
             comm.purgeBuffer(PURGE_TX)
         Next
@@ -279,10 +279,10 @@ Public Class frmConnectSWMx
         ' attempts failed, and any value from 1 to 3 means one of them succeeded.
         If cnt > 3 Then
             'too many tries, give up, report error
-            Log.logMsg(3, "CON: SendACK missed ACK.")
+            Log.logMsg(MessageType.Warning, "CON: SendACK missed ACK.")
             Return False
         Else
-            Log.logMsg(1, "CON: SendACK received [" & receive & "].")
+            Log.logMsg(MessageType.Incoming, "CON: SendACK received [" & receive & "].")
             Return True
         End If
     End Function
@@ -293,7 +293,7 @@ Public Class frmConnectSWMx
         Dim cnt As Integer
         Dim receive As String = ""
         '
-        Log.logMsg(2, "CON: Send&Receive [" & msg & "].")
+        Log.logMsg(MessageType.Outgoing, "CON: Send&Receive [" & msg & "].")
         '
 
         For cnt = 1 To 3                                'do 3 attempts in delivering and receive
@@ -308,22 +308,22 @@ Public Class frmConnectSWMx
             ' testHid match it themselves.
             If receive <> "" Then Exit For
             'didn't got the ACK, then recycle in the serial link and try again
-            Log.logMsg(3, "CON: Send&Receive retry [" & cnt.ToString & "].")
+            Log.logMsg(MessageType.Warning, "CON: Send&Receive retry [" & cnt.ToString & "].")
             comm.purgeBuffer(PURGE_RX)
             comm.purgeBuffer(PURGE_TX)
         Next
         If cnt > 3 Then
             'too many tries, give up, report error
-            Log.logMsg(1, "CON: [" & portName & "] Send&Receive timeout, no msg received.")
+            Log.logMsg(MessageType.Incoming, "CON: [" & portName & "] Send&Receive timeout, no msg received.")
             Return ""
         Else
-            Log.logMsg(1, "CON: Send&Receive received [" & receive & "].")
+            Log.logMsg(MessageType.Incoming, "CON: Send&Receive received [" & receive & "].")
             Return receive
         End If
     End Function
     'send only
     Public Function sendCMD(ByVal msg As String) As Boolean
-        Log.logMsg(2, "CON: SendCMD [" & msg & "].")
+        Log.logMsg(MessageType.Outgoing, "CON: SendCMD [" & msg & "].")
         SyncLock comm
             Return comm.WriteData(msg)
         End SyncLock
@@ -334,29 +334,29 @@ Public Class frmConnectSWMx
         Dim received As String = ""
         '
         received = comm.readLine()
-        Log.logMsg(1, "CON: Receive [" & received & "].")
+        Log.logMsg(MessageType.Incoming, "CON: Receive [" & received & "].")
         '
         Return received
     End Function
 
     Public Sub startContinuosRxData()
         'enable events on serial port
-        Log.logMsg(1, "CON: start RX events.")
+        Log.logMsg(MessageType.Incoming, "CON: start RX events.")
         comm.resumeRX()
         '
-        Log.logMsg(1, "CON: enabled RX events.")
+        Log.logMsg(MessageType.Incoming, "CON: enabled RX events.")
     End Sub
 
     '
     Public Sub stopContinuosRxData()
         'disable event into serial port but do not close the port
         'used for masking events into port during continuous data
-        Log.logMsg(1, "CON: stop RX events")
+        Log.logMsg(MessageType.Incoming, "CON: stop RX events")
         comm.pauseRX()
 
         'wait that it processes the last event
         System.Threading.Thread.Sleep(myDelay)
-        Log.logMsg(1, "CON: RX events stopped.")
+        Log.logMsg(MessageType.Incoming, "CON: RX events stopped.")
     End Sub
 
     ''' <summary>
@@ -381,7 +381,7 @@ Public Class frmConnectSWMx
         Dim bufferTemp(bytesNr) As Byte
         'This interface needs to be standard
 
-        Log.logMsg(2, "CON: Send&ReceiveBuffer [" & msg & "].")
+        Log.logMsg(MessageType.Outgoing, "CON: Send&ReceiveBuffer [" & msg & "].")
         '
         ' this will call the HID version and not the serial version
         '
@@ -405,7 +405,7 @@ Public Class frmConnectSWMx
         Dim bufferTemp(bytesNr) As Byte
         'This interface needs to be standard
 
-        Log.logMsg(2, "CON: ReceiveBuffer.")
+        Log.logMsg(MessageType.Outgoing, "CON: ReceiveBuffer.")
         '
         ' this will call the HID version and not the serial version
         '
@@ -475,7 +475,7 @@ Public Class frmConnectSWMx
         'shutdown the whole thing now this
         comm.ClosePort()
         ' End stops the process at once, so no closing events of this or other forms run.
-        Log.logMsg(0, "CON: exit")
+        Log.logMsg(MessageType.Normal, "CON: exit")
         End
     End Sub
 
@@ -533,7 +533,7 @@ Public Class frmConnectSWMx
         ' DialogResult ends ShowDialog: Mono leaves the other forms disabled when a modal form is only hidden.
         Me.DialogResult = DialogResult.OK
         Me.Visible = False
-        Log.logMsg(0, "CON: continue OFF LINE")
+        Log.logMsg(MessageType.Normal, "CON: continue OFF LINE")
     End Sub
 
     '

@@ -70,21 +70,21 @@ Public Class frmLog
         End If
 
         Log.logTitle("-----")
-        Log.logMsg(0, "===> " & s)
+        Log.logMsg(MessageType.Normal, "===> " & s)
 
         Log.logTitle("System")
-        Log.logMsg(0, [of] & " v" & My.Computer.Info.OSVersion & "].")
-        Log.logMsg(0, "LOG: Stopwacth high resolution [" & Stopwatch.IsHighResolution.ToString & "].")
+        Log.logMsg(MessageType.Normal, [of] & " v" & My.Computer.Info.OSVersion & "].")
+        Log.logMsg(MessageType.Normal, "LOG: Stopwacth high resolution [" & Stopwatch.IsHighResolution.ToString & "].")
 
-        Log.logMsg(0, "LOG: " & Me.lblLogFile.Text)
-        Log.logMsg(0, "LOG: Windows path [" & DetectFramework.WindowsPath & "].")
-        Log.logMsg(0, "LOG: .Net Framework [" & DetectFramework.FrameworkVersion & "].")
+        Log.logMsg(MessageType.Normal, "LOG: " & Me.lblLogFile.Text)
+        Log.logMsg(MessageType.Normal, "LOG: Windows path [" & DetectFramework.WindowsPath & "].")
+        Log.logMsg(MessageType.Normal, "LOG: .Net Framework [" & DetectFramework.FrameworkVersion & "].")
 
-        Log.logMsg(0, "LOG: S/W [" & s & "] vers. [01.09].")
-        Log.logMsg(0, "LOG: Logging alive messages [" & flagAliveMsg.ToString & "].")
-        Log.logMsg(0, "LOG: Logging verbose messages [" & Me.chbMsgVerbose.Checked.ToString & "].")
-        Log.logMsg(0, "LOG: Application messaging: " & "[" & reg.registryRead("Net", "EnableMessaging", False).ToString & "].")
-        Log.logMsg(0, "LOG: Application caption: [" + reg.registryRead("Net", "ApplicationWindowText", "SWRAnalyzer ReceiveMsg") + "].")
+        Log.logMsg(MessageType.Normal, "LOG: S/W [" & s & "] vers. [01.09].")
+        Log.logMsg(MessageType.Normal, "LOG: Logging alive messages [" & flagAliveMsg.ToString & "].")
+        Log.logMsg(MessageType.Normal, "LOG: Logging verbose messages [" & Me.chbMsgVerbose.Checked.ToString & "].")
+        Log.logMsg(MessageType.Normal, "LOG: Application messaging: " & "[" & reg.registryRead("Net", "EnableMessaging", False).ToString & "].")
+        Log.logMsg(MessageType.Normal, "LOG: Application caption: [" + reg.registryRead("Net", "ApplicationWindowText", "SWRAnalyzer ReceiveMsg") + "].")
 
     End Sub
 
@@ -123,12 +123,12 @@ Public Class frmLog
 
         ' The modal box blocks the UI thread, and through Invoke the caller too, until it is
         ' dismissed.
-        If msgType = 5 Then
+        If msgType = MessageType.FatalError Then
             lbHex.ForeColor = Color.Red
             MsgBox(newText, , "FATAL ERROR")
         End If
 
-        If Me.chbMsgVerbose.Checked = True AndAlso msgType = 2 Then
+        If Me.chbMsgVerbose.Checked = True AndAlso msgType = MessageType.Outgoing Then
             newText = findCMD(newText)
         End If
 
@@ -156,23 +156,23 @@ Public Class frmLog
         Next
 
         lbPort.Refresh()
-        Log.logMsg(0, "LOG: Port list " & "[" & listbarString & "].")
+        Log.logMsg(MessageType.Normal, "LOG: Port list " & "[" & listbarString & "].")
     End Sub
 
     Private Sub btnStartStop_Click(sender As System.Object, e As System.EventArgs) Handles btnStartStop.Click
         ' The caption is also the state that displayMsg reads, so both must change together.
         If btnStartStop.Text = "Stop" Then
-            Log.logMsg(0, "LOG: Log window update stopped.")
+            Log.logMsg(MessageType.Normal, "LOG: Log window update stopped.")
             btnStartStop.Text = "Start"
         Else
             btnStartStop.Text = "Stop"
-            Log.logMsg(0, "LOG: Log window update restarted.")
+            Log.logMsg(MessageType.Normal, "LOG: Log window update restarted.")
         End If
     End Sub
 
     Private Sub btnClear_Click(sender As System.Object, e As System.EventArgs) Handles btnClear.Click
         lbHex.Items.Clear()
-        Log.logMsg(0, "LOG: Log window cleared.")
+        Log.logMsg(MessageType.Normal, "LOG: Log window cleared.")
     End Sub
 
     Private Sub btnTestCmd_Click(sender As System.Object, e As System.EventArgs) Handles btnTestCmd.Click
@@ -182,12 +182,12 @@ Public Class frmLog
     Private Sub chbAliveMsg_Click(sender As System.Object, e As System.EventArgs) Handles chbMsgAlive.Click
         flagAliveMsg = chbMsgAlive.Checked
         reg.registryWrite("Main", "DebugAliveMsg", flagAliveMsg)
-        Log.logMsg(0, "LOG: Logging alive messages " & "[" & flagAliveMsg.ToString & "].")
+        Log.logMsg(MessageType.Normal, "LOG: Logging alive messages " & "[" & flagAliveMsg.ToString & "].")
     End Sub
 
     Private Sub chbMsgVerbose_Click(sender As System.Object, e As System.EventArgs) Handles chbMsgVerbose.Click
         reg.registryWrite("Main", "DebugVerboseMsg", Me.chbMsgVerbose.Checked)
-        Log.logMsg(0, "LOG: Logging verbose messages " & "[" & Me.chbMsgVerbose.Checked.ToString & "].")
+        Log.logMsg(MessageType.Normal, "LOG: Logging verbose messages " & "[" & Me.chbMsgVerbose.Checked.ToString & "].")
     End Sub
 
     ''' <summary>
@@ -287,11 +287,11 @@ Public Class frmLog
             Dim text As String = lbHex.Items(e.Index)
 
             ' Coloring the foregound
-            If Val(Mid(text, 10, 1)) = 3 Then
+            If Val(Mid(text, 10, 1)) = MessageType.Warning Then
                 myBrish = Brushes.Blue
-            ElseIf Val(Mid(text, 10, 1)) = 4 Then
+            ElseIf Val(Mid(text, 10, 1)) = MessageType.Error Then
                 myBrish = Brushes.Red
-            ElseIf Val(Mid(text, 10, 1)) = 9 Then
+            ElseIf Val(Mid(text, 10, 1)) = MessageType.Title Then
                 myBrish = Brushes.Green
             Else
                 myBrish = Brushes.Black

@@ -30,7 +30,7 @@ Public Class frmSetUp
             Dim rep As Integer = MsgBox("The SWM unit is not connected." & Chr(13) & "The SWM unit Parameters could be initialized at default values." & Chr(13), MsgBoxStyle.OkCancel + MsgBoxStyle.Exclamation, "SWR Meter")
             ' Cancel leaves the setup at once. OK carries on and edits only the local settings.
             If rep = vbCancel Then Debug.Print("SETUP NOT CONNECTED, cancel and EXIT setup mode") : Me.Close() : Exit Sub
-            Log.logMsg(3, "SET: NOT CONNECTED, continue SETUP mode")
+            Log.logMsg(MessageType.Warning, "SET: NOT CONNECTED, continue SETUP mode")
         Else
             ' Continuous reception is paused while the request/reply reads below run, and
             ' restarted once they finish.
@@ -53,7 +53,7 @@ Public Class frmSetUp
                     ' here. The control then keeps its designer value.
                     Try
                         nudFreqAdjust.Value = BitConverter.ToInt16(rxData, 1)
-                        Log.logMsg(0, "SET: Read FreqAdjust [" & nudFreqAdjust.Value.ToString & "].")
+                        Log.logMsg(MessageType.Normal, "SET: Read FreqAdjust [" & nudFreqAdjust.Value.ToString & "].")
                     Catch ex As Exception
 
                     End Try
@@ -65,7 +65,7 @@ Public Class frmSetUp
                         ' Bytes 1 to 4 of the reply are read as an Int32. The control accepts
                         ' -1,000,000 to 1,000,000.
                         nudFreqOffset.Value = BitConverter.ToInt32(rxData, 1)
-                        Log.logMsg(0, "SET: Read FreqOffset [" & nudFreqOffset.Value.ToString & "].")
+                        Log.logMsg(MessageType.Normal, "SET: Read FreqOffset [" & nudFreqOffset.Value.ToString & "].")
                     Catch ex As Exception
 
                     End Try
@@ -75,7 +75,7 @@ Public Class frmSetUp
                     rxData = frmConnectSWMx.sendAndReceiveBuffer(CMD_GetScaleAdjustA & Chr(13), 3)
                     Try
                         nudChAScaleAdjust.Value = BitConverter.ToInt16(rxData, 1)
-                        Log.logMsg(0, "SET: Read ScaleAdjust chA [" & nudChAScaleAdjust.Value.ToString & "].")
+                        Log.logMsg(MessageType.Normal, "SET: Read ScaleAdjust chA [" & nudChAScaleAdjust.Value.ToString & "].")
                     Catch ex As Exception
 
                     End Try
@@ -160,7 +160,7 @@ Public Class frmSetUp
                 nudnFwdMin.Value = dataRead.meterConfig.nFwdMin
                 nudScaleDelay.Value = dataRead.meterConfig.scalaDelay
             Catch ex As Exception
-                Log.logMsg(3, "SET: OffLine use default [meterConfig].")
+                Log.logMsg(MessageType.Warning, "SET: OffLine use default [meterConfig].")
             End Try
 
 
@@ -194,7 +194,7 @@ Public Class frmSetUp
                 PanelSetUpChannel0.nudScaleMax.Value = dataRead.channelConfig(0).wScalaMax
                 PanelSetUpChannel0.nudScaleMin.Value = dataRead.channelConfig(0).wScalaMin
             Catch ex As Exception
-                Log.logMsg(3, "SET: OffLine use default [channelConfig(0)].")
+                Log.logMsg(MessageType.Warning, "SET: OffLine use default [channelConfig(0)].")
             End Try
             PanelSetUpChannel0.cbOnTop.Checked = reg.registryRead("ChA", "OnTop", False)
 
@@ -221,7 +221,7 @@ Public Class frmSetUp
                 PanelSetUpChannel1.nudScaleMax.Value = dataRead.channelConfig(1).wScalaMax
                 PanelSetUpChannel1.nudScaleMin.Value = dataRead.channelConfig(1).wScalaMin
             Catch ex As Exception
-                Log.logMsg(3, "SET: OffLine use default [channelConfig(1)].")
+                Log.logMsg(MessageType.Warning, "SET: OffLine use default [channelConfig(1)].")
             End Try
 
             PanelSetUpChannel1.cbOnTop.Checked = reg.registryRead("ChB", "OnTop", False)
@@ -251,7 +251,7 @@ Public Class frmSetUp
             ' Zero or negative port numbers are raised to 1.
             If (forcedPortNumber <= 0) Then forcedPortNumber = 1
         Catch
-            Log.logMsg(3, "SET: readParameters OffLine use default.")
+            Log.logMsg(MessageType.Warning, "SET: readParameters OffLine use default.")
         End Try
 
     End Sub
@@ -498,11 +498,11 @@ Public Class frmSetUp
         txData = BitConverter.GetBytes(0)
         frmConnectSWMx.sendBuffer(CMD_SetFreqOffset, txData) '// 43 = W, send 4 bytes
 
-        Log.logMsg(0, "SET: SWMx initialized to factory default.")
+        Log.logMsg(MessageType.Normal, "SET: SWMx initialized to factory default.")
 
         ' The reset is sent last, so every write above has already reached the unit.
         frmConnectSWMx.sendCMD(CMD_RESET_PIC) 'reset to restart 
-        Log.logMsg(0, "SET: send reset to SWMx.")
+        Log.logMsg(MessageType.Normal, "SET: send reset to SWMx.")
     End Sub
 
     ''' <summary>
@@ -518,7 +518,7 @@ Public Class frmSetUp
         ' Only status 0 triggers the warning. Other disconnected states save without one.
         If (frmConnectSWMx.status = 0) Then
             MsgBox("The SWM unit is not connected." & Chr(13) & "The on line parameters will be NOT SAVED.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "SWR Meter")
-            Log.logMsg(3, "SET: SWM unit not Connected, on line parameters NOT SAVED.")
+            Log.logMsg(MessageType.Warning, "SET: SWM unit not Connected, on line parameters NOT SAVED.")
         End If
         updateParameters()
         ' The process ends after the restart request, so nothing after Save runs in this instance.
@@ -577,7 +577,7 @@ Public Class frmSetUp
 
         'write the default data in initialization file / registry
         reg.registryDelete(Nothing, Nothing)
-        Log.logMsg(0, "SET: windows registry deleted.")
+        Log.logMsg(MessageType.Normal, "SET: windows registry deleted.")
 
         Log.logTitle("Exit SETUP and END program")
         ' The application restarts and this process ends, so the cleared registry is read fresh.
@@ -621,9 +621,9 @@ Public Class frmSetUp
             Try
                 Dim filePath As String = OpenFileDialog1.FileName
                 tbSwrUserPgm.Text = filePath
-                Log.logMsg(0, "SET: Alarm pgm to run: " & filePath)
+                Log.logMsg(MessageType.Normal, "SET: Alarm pgm to run: " & filePath)
             Catch ex As Exception
-                Log.logMsg(0, "SET: Alarm pgm to run ERROR " & ex.Message)
+                Log.logMsg(MessageType.Normal, "SET: Alarm pgm to run ERROR " & ex.Message)
             End Try
         End If
         Exit Sub
@@ -651,13 +651,13 @@ Public Class frmSetUp
         '41 = W, send 2 bytes
         Dim newFreqAdjust As Int16 = CShort(nudFreqAdjust.Value)
         Dim txData() As Byte = BitConverter.GetBytes(newFreqAdjust)
-        Log.logMsg(0, "SET: Update FreqAdjust [" & newFreqAdjust.ToString & "].")
+        Log.logMsg(MessageType.Normal, "SET: Update FreqAdjust [" & newFreqAdjust.ToString & "].")
         frmConnectSWMx.sendBuffer(CMD_SetFreqAdjust, txData)
 
         '43 = W, send 4 bytes
         Dim newFreqOffset As Integer = CInt(nudFreqOffset.Value)
         txData = BitConverter.GetBytes(newFreqOffset)
-        Log.logMsg(0, "SET: Update FreqOffset [" & newFreqOffset.ToString & "].")
+        Log.logMsg(MessageType.Normal, "SET: Update FreqOffset [" & newFreqOffset.ToString & "].")
         frmConnectSWMx.sendBuffer(CMD_SetFreqOffset, txData)
     End Sub
 
