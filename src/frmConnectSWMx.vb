@@ -91,9 +91,9 @@ Public Class frmConnectSWMx
         Dim tempStr As String
         Dim idx As Integer
 
-        ' myStatus is 1 while the search runs, 0 when offline and 2 when online. The status
+        ' myStatus is connecting while the search runs, then offline or online. The status
         ' property exposes it.
-        myStatus = 1
+        myStatus = C_StatusConnecting
         'see if we can find any PID with given VID
         '
         Try
@@ -115,7 +115,7 @@ Public Class frmConnectSWMx
                         CommonSWMx.versionFW = Mid(tempStr, 19, 5)
                         CommonSWMx.unitType = idx
                         Log.logMsg(MessageType.Normal, "CON: board [" & Mid(tempStr, 8, 10) & "][" & CommonSWMx.versionFW & "] FOUND on port [" & portName & "].")
-                        myStatus = 2
+                        myStatus = C_StatusOnline
                         '
                         '
                         sendCMD(CMD_LCD_ON)
@@ -125,18 +125,18 @@ Public Class frmConnectSWMx
                 'board not recognized, leave and choose another port
                 Log.logMsg(MessageType.Warning, "CON: board not recognized, got [" & tempStr & "].")
                 ' A board that is not recognised resets unitType to 0 and leaves the unit offline.
-                CommonSWMx.unitType = 0
-                myStatus = 0
+                CommonSWMx.unitType = SWM_Type.None
+                myStatus = C_StatusOffline
                 Return False
             Else
                 Log.logMsg(MessageType.Warning, "CON: *** NO board FOUND ***.")
-                myStatus = 0
+                myStatus = C_StatusOffline
                 Return False
             End If
         Catch ex As Exception
-            myStatus = 0
+            myStatus = C_StatusOffline
             Log.logMsg(MessageType.Normal, "CON: testHid exception [" & ex.Message & "].")
-            myStatus = 0
+            myStatus = C_StatusOffline
             Return False
         End Try
     End Function
@@ -171,7 +171,7 @@ Public Class frmConnectSWMx
     ''' This is raised from comm's handler, and Raise marshals it to any form that handles it.
     ''' </summary>
     Private Sub myThreadConnectionLost(ByVal sender As Object, ByVal status As String)
-        myStatus = 0
+        myStatus = C_StatusOffline
         '
         Raise(connectionLostEvent, New Object() {sender, status})
         '
@@ -219,14 +219,14 @@ Public Class frmConnectSWMx
 #Region " Close Connection "
     Private Sub setOffLine()
         'change state to OFF_LINE
-        myStatus = 0
+        myStatus = C_StatusOffline
         Log.logMsg(MessageType.Normal, "CON: set status offline.")
     End Sub
 
     Private Sub setOnLine()
         'change state to ON_LINE
         Log.logMsg(MessageType.Normal, "CON: set status online.")
-        myStatus = 2
+        myStatus = C_StatusOnline
     End Sub
 
     Public Sub stopConnection()
@@ -243,7 +243,7 @@ Public Class frmConnectSWMx
         '
         sendAck(CMD_EXITCONTROL)
         comm.ClosePort()
-        myStatus = 0
+        myStatus = C_StatusOffline
         Log.logMsg(MessageType.Normal, "CON: connection on port [" & portName & "] closed.")
 
     End Sub
@@ -504,9 +504,9 @@ Public Class frmConnectSWMx
             Me.Refresh()
             '
             tryToConnect()
-            ' Status becomes 2 only through setOnLine, after testHid and testFwVersion both
+            ' Status becomes C_StatusOnline only through setOnLine, after testHid and testFwVersion both
             ' succeed.
-            If status = 2 Then
+            If status = C_StatusOnline Then
                 'found new board, save it and leave
                 Exit For
             Else

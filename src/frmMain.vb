@@ -385,7 +385,7 @@ Public Class frmMain
         ' values below 1, so the setting must be at least 1.
         Me.tmrSwrAlarm.Interval = registryRead("Main", "SwrAlarmDelay", 3) * 1000
         Me.tmrSwrAlarm.Enabled = False
-        If Me.swrAlarmMode <> 0 Then
+        If Me.swrAlarmMode <> C_AlarmOFF Then
             Me.btnSwrAlarm.Visible = True
         Else
             Me.btnSwrAlarm.Visible = False
@@ -774,7 +774,7 @@ Public Class frmMain
             logMsg(LogMsgINFO, "SWR: alarm enabled.")
         Else
             Me.btnSwrAlarm.Text = "Enable SWR Alarm"
-            Me.swrAlarmMode = 0
+            Me.swrAlarmMode = C_AlarmOFF
             Me.tmrSwrAlarm.Enabled = False
             logMsg(LogMsgINFO, "SWR: alarm disabled.")
         End If

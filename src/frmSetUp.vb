@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Setup dialog. It loads settings from the registry and from the unit's cached configuration in
 ''' dataRead, and writes them back on Save. The device is only written to while
-''' frmConnectSWMx.status is 2.
+''' frmConnectSWMx.status is C_StatusOnline.
 ''' </summary>
 Public Class frmSetUp
 
@@ -21,7 +21,7 @@ Public Class frmSetUp
         Log.logTitle("Start SETUP mode")
 
         'ON-LINE check
-        If (frmConnectSWMx.status <> 2) Then
+        If (frmConnectSWMx.status <> C_StatusOnline) Then
             gbBridgeParameters.Enabled = False
             PanelSetUpChannel0.gbBridge.Enabled = False
             PanelSetUpChannel1.gbBridge.Enabled = False
@@ -40,10 +40,10 @@ Public Class frmSetUp
             Select Case unitType
                 ' Types 0 and any unlisted type get no counter settings, so the Frequency page
                 ' stays disabled.
-                Case 0 ' 00 = SWMx connected but not initialized
+                Case SWM_Type.None ' 00 = SWMx connected but not initialized
                     cbFreq.Enabled = False
                     gbFreq.Enabled = False
-                Case 5, 6, 7
+                Case SWM_Type.SWM4, SWM_Type.SWM5, SWM_Type.SWM6
                     ' // 40 = R,  2 bytes
                     Dim rxData(64) As Byte
                     ' The reply value starts at byte 1, so byte 0 is skipped. ToInt16 uses machine
@@ -82,7 +82,7 @@ Public Class frmSetUp
 
                     ' these units do not permit bridge selection
                     disableBridgeType()
-                Case 2, 3 ' old SWM2x units. Does not permit bridge selection
+                Case SWM_Type.SWM3, SWM_Type.SWM3_QRP ' old SWM2x units. Does not permit bridge selection
                     disableBridgeType()
 
                 Case Else
@@ -118,7 +118,7 @@ Public Class frmSetUp
 
         ' Only type 7 units show the ChA scale adjust. Types 5 and 6 still read it, but it stays
         ' hidden.
-        If unitType <> 7 Then
+        If unitType <> SWM_Type.SWM6 Then
             lblChAScaleAdjust.Visible = False
             nudChAScaleAdjust.Visible = False
             btnChAScaleAdjust.Visible = False
@@ -263,7 +263,7 @@ Public Class frmSetUp
     Private Sub updateParameters()
         'aggiorna i valori modificati e inseriti dall'utente nel registry / file di inizializzazione
         Dim ReBootRequired As Boolean = False
-        If (frmConnectSWMx.status = 2) Then
+        If (frmConnectSWMx.status = C_StatusOnline) Then
             frmConnectSWMx.stopContinuosRxData()
         End If
 
@@ -418,13 +418,13 @@ Public Class frmSetUp
         reg.registryWrite("Main", "DebugLogPath", txtDebugLogPath.Text)
 
         ' Only type 7 units receive the channel names and the closing ":502" command.
-        If (ReBootRequired And unitType = 7) Then
+        If (ReBootRequired And unitType = SWM_Type.SWM6) Then
             sendIfOnLineAck(prepChDescr())
             sendIfOnLineAck(":502" & Chr(13))
         End If
 
         ' Reception restarts after the type 7 commands, so their answers are not read by polling.
-        If (frmConnectSWMx.status = 2) Then
+        If (frmConnectSWMx.status = C_StatusOnline) Then
             frmConnectSWMx.startContinuosRxData()
         End If
 
@@ -450,7 +450,7 @@ Public Class frmSetUp
     ''' Does nothing offline. The registry reset is done by the caller.
     ''' </summary>
     Private Sub setFactoryDefault()
-        If (frmConnectSWMx.status <> 2) Then Exit Sub
+        If (frmConnectSWMx.status <> C_StatusOnline) Then Exit Sub
         dataRead.meterConfig.setDefault()
         '
         frmConnectSWMx.sendAck(CMD_SetDelay1 & Format(dataRead.meterConfig.wDelay1, "00000") & Chr(13))
@@ -506,17 +506,17 @@ Public Class frmSetUp
     End Sub
 
     ''' <summary>
-    ''' Silently drops the command unless status is 2.
+    ''' Silently drops the command unless status is C_StatusOnline.
     ''' </summary>
     Private Sub sendIfOnLineAck(ByVal command As String)
-        If (frmConnectSWMx.status = 2) Then
+        If (frmConnectSWMx.status = C_StatusOnline) Then
             frmConnectSWMx.sendAck(command)
         End If
     End Sub
 
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
-        ' Only status 0 triggers the warning. Other disconnected states save without one.
-        If (frmConnectSWMx.status = 0) Then
+        ' Only C_StatusOffline triggers the warning. Other disconnected states save without one.
+        If (frmConnectSWMx.status = C_StatusOffline) Then
             MsgBox("The SWM unit is not connected." & Chr(13) & "The on line parameters will be NOT SAVED.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "SWR Meter")
             Log.logMsg(MessageType.Warning, "SET: SWM unit not Connected, on line parameters NOT SAVED.")
         End If
@@ -565,7 +565,7 @@ Public Class frmSetUp
             Exit Sub
         End If
 
-        If Not frmConnectSWMx.status = 2 Then
+        If Not frmConnectSWMx.status = C_StatusOnline Then
             repR = MsgBox("SWMx device is not connected." & Chr(13) & "ONLY WINDOWS LOCAL default values will be restored." & Chr(13) & "Please confirm.", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, "SetUp - Factory default")
             If (repR = vbCancel) Then
                 Debug.Print("SETUP cancel factory default")
@@ -644,7 +644,7 @@ Public Class frmSetUp
 
     Private Sub btnUpdateSWM4_Click(sender As System.Object, e As System.EventArgs) Handles btnUpdateSWMx.Click
         ' Writing the counter needs the unit online. Offline, the click is ignored.
-        If (Not frmConnectSWMx.status = 2) Then
+        If (Not frmConnectSWMx.status = C_StatusOnline) Then
             Exit Sub
         End If
 
@@ -662,12 +662,12 @@ Public Class frmSetUp
     End Sub
 
     Private Sub tbpAdvanced_Click(sender As System.Object, e As System.EventArgs) Handles tbpAdvanced.Click
-        If unitType = 7 And frmConnectSWMx.status = 2 Then
+        If unitType = SWM_Type.SWM6 And frmConnectSWMx.status = C_StatusOnline Then
         End If
     End Sub
 
     Private Sub btnChAScaleAdjust_Click(sender As System.Object, e As System.EventArgs) Handles btnChAScaleAdjust.Click
-        If (frmConnectSWMx.status = 2) Then
+        If (frmConnectSWMx.status = C_StatusOnline) Then
             ' The maximum of 99999 still fits five digits. For example, 1000 is sent as ":4401000"
             ' followed by CR.
             frmConnectSWMx.sendCMD(CMD_SetScaleAdjustA & Format(nudChAScaleAdjust.Value, "00000") & Chr(13))
