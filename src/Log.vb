@@ -1,5 +1,5 @@
 Module Log
-    Public debugLogFileName As String = "C:\SWMxDebug.log"
+    Public debugLogFileName As String = "C:\" & DEBUG_LOG_FILENAME
     Public flagDebug As Boolean = False
 
     Public lockFile As New Object

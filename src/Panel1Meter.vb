@@ -116,7 +116,7 @@ Public Class Panel1Meter
             swrStr = "---"
 
         Else
-            swrStr = "1:" & Format(channelData.swrValue, "0.0")
+            swrStr = "1:" & Format(channelData.swrValue, FORMAT_SWR)
         End If
         grp.Graphics.DrawString(swrStr, font2, _brush, 208, 177)
 

@@ -150,7 +150,7 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
         ElseIf channelData.wFwdMax = 0 Then
             strSwr = "---"
         Else
-            strSwr = "1:" + Format(channelData.swrValue, "0.0")
+            strSwr = "1:" + Format(channelData.swrValue, FORMAT_SWR)
         End If
 
         Buffer.Graphics.DrawString(strSwr, font2, _brush, 250, 132)

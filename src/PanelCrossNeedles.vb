@@ -130,7 +130,7 @@ Partial Public Class PanelCrossNeedles
         If channelData.swrValue >= 5 Then
             s = "HIG"
         Else
-            s = "1:" & Format(channelData.swrValue, "0.0")
+            s = "1:" & Format(channelData.swrValue, FORMAT_SWR)
         End If
         Buffer.Graphics.DrawString(s, font2, _brush, 250, 132)
 

@@ -116,7 +116,7 @@ Partial Public Class PanelDigital
         ElseIf channelData.wFwdMax = 0 Then
             strFfd = "---"
         Else
-            strFfd = "1:" + Format(channelData.swrValue, "0.0")
+            strFfd = "1:" + Format(channelData.swrValue, FORMAT_SWR)
         End If
         bufMeter.Graphics.DrawString(strFfd, font2, _brush, 120, 55)
 

@@ -474,19 +474,17 @@ Public Class SerialHID
                         If (success) Then
                             '-if not, then this isn't the device we want...
                             '-it must be a different HID device
-                            If (MyHid.DeviceAttributes.VendorID = &H4D8) And (MyHid.DeviceAttributes.ProductID = &HFE01) Then
+                            If (MyHid.DeviceAttributes.VendorID = VENDOR_ID) And (MyHid.DeviceAttributes.ProductID = PRODUCT_ID) Then
 
                                 ' Only this VID/PID pair is accepted. The first matching path
                                 ' wins.
                                 myDeviceDetected = True
                                 '-save off the device path name (needed in WM_DEVICECHANGE messages)
                                 myDevicePathName = myDevices(detailIndex)
-                                ' The ids in this message are literals, not read from
-                                ' DeviceAttributes; change them together with the test above.
                                 Log.logMsg(MessageType.Normal, _
                                            "HID: SWM unit board detected " & _
-                                           "VID[" & Hex(&H4D8).PadLeft(4, "0"c) & "] " & _
-                                           "PID[" & Hex(&HFE01).PadLeft(4, "0"c) & "]" & _
+                                           "VID[" & Hex(VENDOR_ID).PadLeft(4, "0"c) & "] " & _
+                                           "PID[" & Hex(PRODUCT_ID).PadLeft(4, "0"c) & "]" & _
                                            "[" & Hex(MyHid.DeviceAttributes.VersionNumber).PadLeft(4, "0"c) & "]" & _
                                            ".")
                             Else

@@ -31,7 +31,7 @@ Public Class frmConnectSWMx
         Me.Icon = My.Resources.serialPort
 
         '
-        lblAuthor.Text = "SWMeter by jdoe v01.09"
+        lblAuthor.Text = "SWMeter by jdoe v" & CURRENT_SW
 
         ProgressBar1.Visible = False
         _bridge = reg.registryRead("Main", "Bridge", "NONE")

@@ -80,7 +80,7 @@ Public Class frmLog
         Log.logMsg(MessageType.Normal, "LOG: Windows path [" & DetectFramework.WindowsPath & "].")
         Log.logMsg(MessageType.Normal, "LOG: .Net Framework [" & DetectFramework.FrameworkVersion & "].")
 
-        Log.logMsg(MessageType.Normal, "LOG: S/W [" & s & "] vers. [01.09].")
+        Log.logMsg(MessageType.Normal, "LOG: S/W [" & s & "] vers. [" & CURRENT_SW & "].")
         Log.logMsg(MessageType.Normal, "LOG: Logging alive messages [" & flagAliveMsg.ToString & "].")
         Log.logMsg(MessageType.Normal, "LOG: Logging verbose messages [" & Me.chbMsgVerbose.Checked.ToString & "].")
         Log.logMsg(MessageType.Normal, "LOG: Application messaging: " & "[" & reg.registryRead("Net", "EnableMessaging", False).ToString & "].")

@@ -85,7 +85,7 @@ Public Class frmMain
         Next
         Call updateRegistry()
 
-        debugLogFileName = (registryRead("Main", "DebugLogPath", getdataDir()) + "\" + "SWMxDebug.log")
+        debugLogFileName = (registryRead("Main", "DebugLogPath", getdataDir()) + "\" + DEBUG_LOG_FILENAME)
         If Log.flagDebug And registryRead("Main", "EnableDebugLog", False) Then frmLog.Show()
 
         Me.flagMessaging = registryRead("Net", "EnableMessaging", False)
@@ -404,16 +404,16 @@ Public Class frmMain
     Private Sub updateRegistry()
         Dim currentVer As String
 
-        currentVer = registryRead("Main", "Version", "01.09")
-        If currentVer = "01.09" Then Exit Sub
+        currentVer = registryRead("Main", "Version", CURRENT_SW)
+        If currentVer = CURRENT_SW Then Exit Sub
 
         ' Versions are compared as text. This orders correctly only while both use the same
         ' "NN.NN" form: "01.10" < "02.04" holds, but "1.10" would sort after "02.04".
         If currentVer < "02.04" Then Call registryDelete(Nothing, Nothing)
 
-        ' The stored version is always reset to "01.09", so the check above returns early on the
-        ' next start.
-        currentVer = "01.09"
+        ' The stored version is always reset to CURRENT_SW, so the check above returns early on
+        ' the next start.
+        currentVer = CURRENT_SW
         Call registryWrite("Main", "Version", currentVer)
     End Sub
     Private Sub setOnLineLed(ByVal status As Integer)
@@ -470,7 +470,7 @@ Public Class frmMain
         Dim line As String
 
         datalogClear = registryRead("Main", "DataPwrZero", False)
-        Me.dataLogFileName = (registryRead("Main", "DataLogPath", getdataDir()) + "\" + "SWMx.csv")
+        Me.dataLogFileName = (registryRead("Main", "DataLogPath", getdataDir()) + "\" + DATA_LOG_FILENAME)
 
         Log.logTitle("Start DataLog mode")
         Try
@@ -555,13 +555,13 @@ Public Class frmMain
     Private Sub writeRecord(ByVal stream As StreamWriter, ByVal data As data.chData)
 
         Try
-            stream.Write(";")
+            stream.Write(CSV_CHAR)
             stream.Write(data.wFwd)
-            stream.Write(";")
+            stream.Write(CSV_CHAR)
             stream.Write(data.wRev)
-            stream.Write(";")
+            stream.Write(CSV_CHAR)
             stream.Write(data.wFwdMax)
-            stream.Write(";")
+            stream.Write(CSV_CHAR)
             stream.Write(data.wRevMax)
 
         Catch ex As Exception
@@ -902,7 +902,7 @@ Public Class frmMain
         Select Case m.Msg
             ' This message is handled here in full and is never passed to MyBase.WndProc. Only a
             ' wParam of 7 acts on the connection; the arrival and removal codes just return.
-            Case &H219  ' WM_DEVICECHANGE
+            Case WM_DEVICECHANGE
                 ' Get the type of event, DBT_DEVICEARRIVAL or DBT_DEVICEREMOVECOMPLETE
                 Try
                     If (m.WParam.ToInt32 = 32768) Then

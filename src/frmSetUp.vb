@@ -108,7 +108,7 @@ Public Class frmSetUp
         Next
 
         readParameters()
-        lblSWversion.Text = "S/W v01.09  -  " & descrFW & " F/W v" & versionFW
+        lblSWversion.Text = "S/W v" & CURRENT_SW & "  -  " & descrFW & " F/W v" & versionFW
 
         ' ckbDebug is only set by readParameters, so this check must come after it. Without the
         ' Debug flag in the registry the Debug page is removed.
@@ -150,7 +150,7 @@ Public Class frmSetUp
         ckbDebug.Checked = reg.registryRead("Main", "Debug", False)
         '
         txtDebugLogPath.Text = reg.registryRead("Main", "DebugLogPath", getdataDir())
-        lblDebugLogPath.Text = "[SWMxDebug.log] file path"
+        lblDebugLogPath.Text = "[" & DEBUG_LOG_FILENAME & "] file path"
 
         'used also to initialize strings and avoid INDEX exceptions
         Try
@@ -238,7 +238,7 @@ Public Class frmSetUp
 
             '
             txtDataLogPath.Text = reg.registryRead("Main", "DataLogPath", getdataDir())
-            lblDataLogPath.Text = "[SWMx.csv] file path"
+            lblDataLogPath.Text = "[" & DATA_LOG_FILENAME & "] file path"
             cbDataLogPwrZero.Checked = reg.registryRead("Main", "DataPwrZero", False)
             cbDataLogClearFile.Checked = reg.registryRead("Main", "DataClear", False)
             nudDataLogTime.Value = reg.registryRead("Main", "DataTime", 1000)
@@ -272,22 +272,22 @@ Public Class frmSetUp
             dataRead.meterConfig.wDelay1 = nudDelay1.Value
             ' The value is sent as five zero-padded digits. For example, 30 becomes ":2300030"
             ' followed by CR.
-            sendIfOnLineAck(CMD_SetDelay1 & Format(dataRead.meterConfig.wDelay1, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetDelay1 & Format(dataRead.meterConfig.wDelay1, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If Me.nudDelay2.Value <> dataRead.meterConfig.wDelay2 Then
             dataRead.meterConfig.wDelay2 = nudDelay2.Value
-            sendIfOnLineAck(CMD_SetDelay2 & Format(dataRead.meterConfig.wDelay2, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetDelay2 & Format(dataRead.meterConfig.wDelay2, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If nudnFwdMin.Value <> dataRead.meterConfig.nFwdMin Then
             dataRead.meterConfig.nFwdMin = nudnFwdMin.Value
-            sendIfOnLineAck(CMD_SetnFwdMin & Format(dataRead.meterConfig.nFwdMin, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetnFwdMin & Format(dataRead.meterConfig.nFwdMin, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If nudScaleDelay.Value <> dataRead.meterConfig.scalaDelay Then
             dataRead.meterConfig.scalaDelay = nudScaleDelay.Value
-            sendIfOnLineAck(CMD_SetScaleDelay & Format(dataRead.meterConfig.scalaDelay, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleDelay & Format(dataRead.meterConfig.scalaDelay, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
 
@@ -314,19 +314,19 @@ Public Class frmSetUp
         reg.registryWrite("ChA", "OnTop", PanelSetUpChannel0.cbOnTop.Checked)
         If Me.PanelSetUpChannel0.nudMaxSwr.Value <> dataRead.channelConfig(0).maxSWR Then
             dataRead.channelConfig(0).maxSWR = PanelSetUpChannel0.nudMaxSwr.Value
-            sendIfOnLineAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If Me.PanelSetUpChannel0.nudScaleMin.Value <> dataRead.channelConfig(0).wScalaMin Then
             dataRead.channelConfig(0).wScalaMin = PanelSetUpChannel0.nudScaleMin.Value
             ' The scale minimum is sent times ten. For example, 5 becomes "00050".
-            sendIfOnLineAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
 
         If Me.PanelSetUpChannel0.nudScaleMax.Value <> dataRead.channelConfig(0).wScalaMax Then
             dataRead.channelConfig(0).wScalaMax = PanelSetUpChannel0.nudScaleMax.Value
-            sendIfOnLineAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
 
@@ -346,7 +346,7 @@ Public Class frmSetUp
         End If
         ' This is sent on every save, whether the box changed or not, so ReBootRequired is always
         ' True from here on.
-        sendIfOnLineAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, "00000") & Chr(13))
+        sendIfOnLineAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, FORMAT_Z5) & Chr(13))
         ReBootRequired = True
 
         reg.registryWrite("ChA", "Meter", PanelSetUpChannel0.comboGui.SelectedIndex)
@@ -361,17 +361,17 @@ Public Class frmSetUp
         'Globals updates
         If (Me.PanelSetUpChannel1.nudMaxSwr.Value <> dataRead.channelConfig(1).maxSWR) Then
             dataRead.channelConfig(1).maxSWR = PanelSetUpChannel1.nudMaxSwr.Value
-            sendIfOnLineAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If Me.PanelSetUpChannel1.nudScaleMin.Value <> dataRead.channelConfig(1).wScalaMin Then
             dataRead.channelConfig(1).wScalaMin = PanelSetUpChannel1.nudScaleMin.Value
-            sendIfOnLineAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If Me.PanelSetUpChannel1.nudScaleMax.Value <> dataRead.channelConfig(1).wScalaMax Then
             dataRead.channelConfig(1).wScalaMax = PanelSetUpChannel1.nudScaleMax.Value
-            sendIfOnLineAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, "00000") & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If PanelSetUpChannel1.cbExpandBar.Checked = True Then
@@ -387,7 +387,7 @@ Public Class frmSetUp
             ReBootRequired = True
         End If
 
-        sendIfOnLineAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, "00000") & Chr(13))
+        sendIfOnLineAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, FORMAT_Z5) & Chr(13))
         ReBootRequired = True
 
         reg.registryWrite("ChB", "Meter", PanelSetUpChannel1.comboGui.SelectedIndex)
@@ -453,38 +453,38 @@ Public Class frmSetUp
         If (frmConnectSWMx.status <> C_StatusOnline) Then Exit Sub
         dataRead.meterConfig.setDefault()
         '
-        frmConnectSWMx.sendAck(CMD_SetDelay1 & Format(dataRead.meterConfig.wDelay1, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetDelay2 & Format(dataRead.meterConfig.wDelay2, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetnFwdMin & Format(dataRead.meterConfig.nFwdMin, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleDelay & Format(dataRead.meterConfig.scalaDelay, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetDelay1 & Format(dataRead.meterConfig.wDelay1, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetDelay2 & Format(dataRead.meterConfig.wDelay2, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetnFwdMin & Format(dataRead.meterConfig.nFwdMin, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleDelay & Format(dataRead.meterConfig.scalaDelay, FORMAT_Z5) & Chr(13))
 
         '
         dataRead.channelConfig(0).setDefault()
         '
-        frmConnectSWMx.sendAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, FORMAT_Z5) & Chr(13))
         '
         If PanelSetUpChannel0.cbExpandBar.Checked = True Then
             dataRead.channelConfig(0).scalaExp = 512
         Else
             dataRead.channelConfig(0).scalaExp = 0
         End If
-        frmConnectSWMx.sendAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, "00000") & Chr(13)) ' channel A
+        frmConnectSWMx.sendAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, FORMAT_Z5) & Chr(13)) ' channel A
         frmConnectSWMx.sendCMD(CMD_SetScaleAdjustA & "00100" & Chr(13)) ' ChA scale adjust
         '
         dataRead.channelConfig(1).setDefault()
         ' 
-        frmConnectSWMx.sendAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, "00000") & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, "00000") & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, FORMAT_Z5) & Chr(13))
         '
         If PanelSetUpChannel1.cbExpandBar.Checked = True Then
             dataRead.channelConfig(1).scalaExp = 512
         Else
             dataRead.channelConfig(1).scalaExp = 0
         End If
-        frmConnectSWMx.sendAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, "00000") & Chr(13)) ' channel B
+        frmConnectSWMx.sendAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, FORMAT_Z5) & Chr(13)) ' channel B
         '
         Dim rescale As String = dataRead.channelConfig(0).scala1.ToString
         rescale = rescale & dataRead.channelConfig(0).scala2.ToString
@@ -670,7 +670,7 @@ Public Class frmSetUp
         If (frmConnectSWMx.status = C_StatusOnline) Then
             ' The maximum of 99999 still fits five digits. For example, 1000 is sent as ":4401000"
             ' followed by CR.
-            frmConnectSWMx.sendCMD(CMD_SetScaleAdjustA & Format(nudChAScaleAdjust.Value, "00000") & Chr(13))
+            frmConnectSWMx.sendCMD(CMD_SetScaleAdjustA & Format(nudChAScaleAdjust.Value, FORMAT_Z5) & Chr(13))
         End If
     End Sub
 End Class
