@@ -282,7 +282,7 @@ Public Class Panel1Meter
     Private Sub tsmAutoscale_Click(sender As System.Object, e As System.EventArgs) Handles tsmAutoscale.Click
         ' Channel 0 and channel 1 use different scale commands. Each menu item is followed by
         ' ":11".
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmConnectSWMx.sendAck(CMD_ScalaAutoA)
             frmCommand.pushButton("AutoA")
         Else
@@ -292,7 +292,7 @@ Public Class Panel1Meter
         frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub tsmScale1_Click(sender As System.Object, e As System.EventArgs) Handles tsmScale1.Click
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmCommand.pushButton("Scala1A")
             frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
@@ -302,7 +302,7 @@ Public Class Panel1Meter
         frmConnectSWMx.sendCMD(CMD_StartData)
     End Sub
     Private Sub tsmScale2_Click(sender As System.Object, e As System.EventArgs) Handles tsmScale2.Click
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmCommand.pushButton("Scala2A")
             frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else

@@ -319,7 +319,7 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
     Private Sub tsmAutoscale_Click(sender As Object, e As EventArgs) Handles tsmAutoscale.Click
         ' Channel 0 uses codes :30 to :32 and the other channel uses :33 to :35. Every scale
         ' choice is followed by :11.
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmConnectSWMx.sendAck(CMD_ScalaAutoA)
             frmCommand.pushButton("AutoA")
         Else
@@ -332,7 +332,7 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
     End Sub
 
     Private Sub tsmScale1_Click(sender As Object, e As EventArgs) Handles tsmScale1.Click
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmCommand.pushButton("Scala1A")
             frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
@@ -345,7 +345,7 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
     End Sub
 
     Private Sub tsmScale2_Click(sender As Object, e As EventArgs) Handles tsmScale2.Click
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmCommand.pushButton("Scala2A")
             frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else

@@ -189,7 +189,7 @@ Partial Public Class PanelCrossNeedles
 
         ' Channel 0 sends the A codes and every other channel sends the B codes; ":11" follows in
         ' every case.
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmConnectSWMx.sendAck(CMD_ScalaAutoA)
 
             frmCommand.pushButton("AutoA")
@@ -206,7 +206,7 @@ Partial Public Class PanelCrossNeedles
 
     Private Sub tsmScale1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmScale1.Click
 
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmCommand.pushButton("Scala1A")
             frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
@@ -218,7 +218,7 @@ Partial Public Class PanelCrossNeedles
 
     Private Sub tsmScale2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmScale2.Click
 
-        If chNumber = 0 Then
+        If chNumber = chA_idx Then
             frmCommand.pushButton("Scala2A")
             frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else

@@ -176,7 +176,7 @@ Partial Public Class PanelDigital
 
         ' Channel 0 gets the A commands; every other channel number gets the B commands. :11
         ' always follows the per-channel command.
-        If Me.chNumber = 0 Then
+        If Me.chNumber = chA_idx Then
             frmConnectSWMx.sendAck(CMD_ScalaAutoA)
             frmCommand.pushButton("AutoA")
         Else
@@ -191,7 +191,7 @@ Partial Public Class PanelDigital
 
     Private Sub tsmScale1_Click(sender As Object, e As EventArgs) Handles tsmScale1.Click
 
-        If Me.chNumber = 0 Then
+        If Me.chNumber = chA_idx Then
             frmCommand.pushButton("Scala1A")
             frmConnectSWMx.sendAck(CMD_Scala100A)
         Else
@@ -204,7 +204,7 @@ Partial Public Class PanelDigital
 
     Private Sub tsmScale2_Click(sender As Object, e As EventArgs) Handles tsmScale2.Click
 
-        If Me.chNumber = 0 Then
+        If Me.chNumber = chA_idx Then
             frmCommand.pushButton("Scala2A")
             frmConnectSWMx.sendAck(CMD_Scala1KA)
         Else

@@ -16,8 +16,8 @@ Module dataRead
     ''' makes Convert.ToInt32 throw to the caller.
     ''' </summary>
     Public Sub readBridgeType(ByVal strBridge As String)
-        channelConfig(0).bridgeType = Convert.ToInt32(Mid(strBridge, 2, 1))
-        channelConfig(1).bridgeType = Convert.ToInt32(Mid(strBridge, 3, 1))
+        channelConfig(chA_idx).bridgeType = Convert.ToInt32(Mid(strBridge, 2, 1))
+        channelConfig(chB_idx).bridgeType = Convert.ToInt32(Mid(strBridge, 3, 1))
     End Sub
 
     ''' <summary>
@@ -28,24 +28,24 @@ Module dataRead
     Public Sub readScaleMultiplier(ByVal strScale As String)
         '12345... :36
         Try
-            channelConfig(0).scala1 = Convert.ToInt32(Mid(strScale, 2, 1))
-            channelConfig(0).scala2 = Convert.ToInt32(Mid(strScale, 3, 1))
-            channelConfig(1).scala1 = Convert.ToInt32(Mid(strScale, 4, 1))
-            channelConfig(1).scala2 = Convert.ToInt32(Mid(strScale, 5, 1))
+            channelConfig(chA_idx).scala1 = Convert.ToInt32(Mid(strScale, 2, 1))
+            channelConfig(chA_idx).scala2 = Convert.ToInt32(Mid(strScale, 3, 1))
+            channelConfig(chB_idx).scala1 = Convert.ToInt32(Mid(strScale, 4, 1))
+            channelConfig(chB_idx).scala2 = Convert.ToInt32(Mid(strScale, 5, 1))
         Catch ex As Exception
         End Try
-        valoriScala(channelConfig(0).scala1)
-        channelConfig(0).scala1Desc = scalaDesc
-        channelConfig(0).scala1Watt = scalaWatt
-        valoriScala(channelConfig(0).scala2)
-        channelConfig(0).scala2Desc = scalaDesc
-        channelConfig(0).scala2Watt = scalaWatt
-        valoriScala(channelConfig(1).scala1)
-        channelConfig(1).scala1Desc = scalaDesc
-        channelConfig(1).scala1Watt = scalaWatt
-        valoriScala(channelConfig(1).scala2)
-        channelConfig(1).scala2Desc = scalaDesc
-        channelConfig(1).scala2Watt = scalaWatt
+        valoriScala(channelConfig(chA_idx).scala1)
+        channelConfig(chA_idx).scala1Desc = scalaDesc
+        channelConfig(chA_idx).scala1Watt = scalaWatt
+        valoriScala(channelConfig(chA_idx).scala2)
+        channelConfig(chA_idx).scala2Desc = scalaDesc
+        channelConfig(chA_idx).scala2Watt = scalaWatt
+        valoriScala(channelConfig(chB_idx).scala1)
+        channelConfig(chB_idx).scala1Desc = scalaDesc
+        channelConfig(chB_idx).scala1Watt = scalaWatt
+        valoriScala(channelConfig(chB_idx).scala2)
+        channelConfig(chB_idx).scala2Desc = scalaDesc
+        channelConfig(chB_idx).scala2Watt = scalaWatt
     End Sub
 
     ''' <summary>
@@ -72,28 +72,28 @@ Module dataRead
         meterConfig.nFwdMin = CInt(Val(Mid(strConfig, 2, 5)))
         meterConfig.wDelay1 = CInt(Val(Mid(strConfig, 7, 5)))
         meterConfig.wDelay2 = CInt(Val(Mid(strConfig, 12, 5)))
-        channelConfig(0).maxSWR = CInt(Val(Mid(strConfig, 17, 5)))
-        channelConfig(1).maxSWR = CInt(Val(Mid(strConfig, 22, 5)))
-        channelConfig(0).wScalaMin = CInt(Val(Mid(strConfig, 27, 5)) \ 10)
-        channelConfig(0).wScalaMax = CInt(Val(Mid(strConfig, 32, 5)) \ 10)
-        channelConfig(1).wScalaMin = CInt(Val(Mid(strConfig, 37, 5)) \ 10)
-        channelConfig(1).wScalaMax = CInt(Val(Mid(strConfig, 42, 5)) \ 10)
+        channelConfig(chA_idx).maxSWR = CInt(Val(Mid(strConfig, 17, 5)))
+        channelConfig(chB_idx).maxSWR = CInt(Val(Mid(strConfig, 22, 5)))
+        channelConfig(chA_idx).wScalaMin = CInt(Val(Mid(strConfig, 27, 5)) \ 10)
+        channelConfig(chA_idx).wScalaMax = CInt(Val(Mid(strConfig, 32, 5)) \ 10)
+        channelConfig(chB_idx).wScalaMin = CInt(Val(Mid(strConfig, 37, 5)) \ 10)
+        channelConfig(chB_idx).wScalaMax = CInt(Val(Mid(strConfig, 42, 5)) \ 10)
         meterConfig.scalaDelay = CInt(Val(Mid(strConfig, 47, 5)))
-        channelConfig(0).scalaExp = CInt(Val(Mid(strConfig, 52, 5)))
-        channelConfig(1).scalaExp = CInt(Val(Mid(strConfig, 57, 5)))
+        channelConfig(chA_idx).scalaExp = CInt(Val(Mid(strConfig, 52, 5)))
+        channelConfig(chB_idx).scalaExp = CInt(Val(Mid(strConfig, 57, 5)))
     End Sub
 
     Public Sub readLocalConfig()
-        channelConfig(0).channelDescription = CStr(reg.registryRead("ChA", "Name", "Channel A"))
-        channelConfig(1).channelDescription = CStr(reg.registryRead("ChB", "Name", "Channel B"))
-        channelConfig(0).peakDelay = CSng(reg.registryRead("ChA", "PeakDelay", 1))
-        channelConfig(1).peakDelay = CSng(reg.registryRead("ChB", "PeakDelay", 1))
-        channelConfig(0).peakDown = CSng(reg.registryRead("ChA", "PeakDown", 2))
-        channelConfig(1).peakDown = CSng(reg.registryRead("ChB", "PeakDown", 2))
-        channelConfig(0).meterType = CInt(reg.registryRead("ChA", "Meter", 0))
-        channelConfig(1).meterType = CInt(reg.registryRead("ChB", "Meter", 0))
-        channelConfig(0).bridgeType = CInt(reg.registryRead("ChA", "BridgeType", 0))
-        channelConfig(1).bridgeType = CInt(reg.registryRead("ChB", "BridgeType", 0))
+        channelConfig(chA_idx).channelDescription = CStr(reg.registryRead("ChA", "Name", "Channel A"))
+        channelConfig(chB_idx).channelDescription = CStr(reg.registryRead("ChB", "Name", "Channel B"))
+        channelConfig(chA_idx).peakDelay = CSng(reg.registryRead("ChA", "PeakDelay", 1))
+        channelConfig(chB_idx).peakDelay = CSng(reg.registryRead("ChB", "PeakDelay", 1))
+        channelConfig(chA_idx).peakDown = CSng(reg.registryRead("ChA", "PeakDown", 2))
+        channelConfig(chB_idx).peakDown = CSng(reg.registryRead("ChB", "PeakDown", 2))
+        channelConfig(chA_idx).meterType = CInt(reg.registryRead("ChA", "Meter", 0))
+        channelConfig(chB_idx).meterType = CInt(reg.registryRead("ChB", "Meter", 0))
+        channelConfig(chA_idx).bridgeType = CInt(reg.registryRead("ChA", "BridgeType", 0))
+        channelConfig(chB_idx).bridgeType = CInt(reg.registryRead("ChB", "BridgeType", 0))
     End Sub
 
     Public Function readSwrAlarm(ByVal bufferRx() As Byte) As Boolean

@@ -66,9 +66,9 @@ Public Class frmCommand
         End Select
 
         ' write to boxes the scale mode
-        gbChannelA.Text = "[A] " & channelConfig(0).channelDescription
-        rbScaleA1.Text = channelConfig(0).scala1Desc
-        rbScaleA2.Text = channelConfig(0).scala2Desc
+        gbChannelA.Text = "[A] " & channelConfig(chA_idx).channelDescription
+        rbScaleA1.Text = channelConfig(chA_idx).scala1Desc
+        rbScaleA2.Text = channelConfig(chA_idx).scala2Desc
 
         Dim m As data.chData
         m = frmChA.panelChA.meterData
@@ -86,9 +86,9 @@ Public Class frmCommand
             End Select
         End If
 
-        gbChannelB.Text = "[B] " & channelConfig(1).channelDescription
-        rbScaleB1.Text = channelConfig(1).scala1Desc
-        rbScaleB2.Text = channelConfig(1).scala2Desc
+        gbChannelB.Text = "[B] " & channelConfig(chB_idx).channelDescription
+        rbScaleB1.Text = channelConfig(chB_idx).scala1Desc
+        rbScaleB2.Text = channelConfig(chB_idx).scala2Desc
 
         m = frmChB.panelChB.meterData
         If gbChannelB.Enabled = True Then

@@ -375,10 +375,10 @@ Public Class frmMain
         End If
 
         frmChA.Show()
-        btnChA.Text = dataRead.channelConfig(0).channelDescription
+        btnChA.Text = dataRead.channelConfig(chA_idx).channelDescription
 
         frmChB.Show()
-        btnChB.Text = dataRead.channelConfig(1).channelDescription
+        btnChB.Text = dataRead.channelConfig(chB_idx).channelDescription
 
         Me.swrAlarmMode = registryRead("Main", "SwrAlarmMode", 0)
         ' SwrAlarmDelay is in seconds, so the default 3 gives 3000 ms. Timer.Interval rejects

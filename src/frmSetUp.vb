@@ -188,18 +188,18 @@ Public Class frmSetUp
             Me.PanelSetUpChannel0.Location = New Point(0, 0)
             PanelSetUpChannel0.tbChannelDesc.Text = reg.registryRead("ChA", "Name", "Channel A")
             Try
-                PanelSetUpChannel0.comboScaleMult1.Text = dataRead.channelConfig(0).scala1Desc
-                PanelSetUpChannel0.comboScaleMult2.Text = dataRead.channelConfig(0).scala2Desc
-                PanelSetUpChannel0.nudMaxSwr.Value = dataRead.channelConfig(0).maxSWR
-                PanelSetUpChannel0.nudScaleMax.Value = dataRead.channelConfig(0).wScalaMax
-                PanelSetUpChannel0.nudScaleMin.Value = dataRead.channelConfig(0).wScalaMin
+                PanelSetUpChannel0.comboScaleMult1.Text = dataRead.channelConfig(chA_idx).scala1Desc
+                PanelSetUpChannel0.comboScaleMult2.Text = dataRead.channelConfig(chA_idx).scala2Desc
+                PanelSetUpChannel0.nudMaxSwr.Value = dataRead.channelConfig(chA_idx).maxSWR
+                PanelSetUpChannel0.nudScaleMax.Value = dataRead.channelConfig(chA_idx).wScalaMax
+                PanelSetUpChannel0.nudScaleMin.Value = dataRead.channelConfig(chA_idx).wScalaMin
             Catch ex As Exception
                 Log.logMsg(MessageType.Warning, "SET: OffLine use default [channelConfig(0)].")
             End Try
             PanelSetUpChannel0.cbOnTop.Checked = reg.registryRead("ChA", "OnTop", False)
 
             ' A scalaExp of 512 means the expanded bar. updateParameters writes 512 or 0 back.
-            If (dataRead.channelConfig(0).scalaExp = 512) Then
+            If (dataRead.channelConfig(chA_idx).scalaExp = 512) Then
                 PanelSetUpChannel0.cbExpandBar.Checked = True
             Else
                 PanelSetUpChannel0.cbExpandBar.Checked = False
@@ -207,7 +207,7 @@ Public Class frmSetUp
             PanelSetUpChannel0.comboGui.SelectedIndex = reg.registryRead("ChA", "Meter", 0)
             ' The bridge type is used directly as a combo index. This only works because the combo
             ' was filled from bridgeTypeArray above.
-            PanelSetUpChannel0.comboSwrBridge.SelectedIndex = dataRead.channelConfig(0).bridgeType
+            PanelSetUpChannel0.comboSwrBridge.SelectedIndex = dataRead.channelConfig(chA_idx).bridgeType
             PanelSetUpChannel0.nudPeakDelay.Value = reg.registryRead("ChA", "PeakDelay", 1)
             PanelSetUpChannel0.nudPeakDown.Value = reg.registryRead("ChA", "PeakDown", 5)
 
@@ -215,24 +215,24 @@ Public Class frmSetUp
             Me.PanelSetUpChannel1.Location = New Point(0, 0)
             PanelSetUpChannel1.tbChannelDesc.Text = reg.registryRead("ChB", "Name", "Channel B")
             Try
-                PanelSetUpChannel1.comboScaleMult1.Text = dataRead.channelConfig(1).scala1Desc
-                PanelSetUpChannel1.comboScaleMult2.Text = dataRead.channelConfig(1).scala2Desc
-                PanelSetUpChannel1.nudMaxSwr.Value = dataRead.channelConfig(1).maxSWR
-                PanelSetUpChannel1.nudScaleMax.Value = dataRead.channelConfig(1).wScalaMax
-                PanelSetUpChannel1.nudScaleMin.Value = dataRead.channelConfig(1).wScalaMin
+                PanelSetUpChannel1.comboScaleMult1.Text = dataRead.channelConfig(chB_idx).scala1Desc
+                PanelSetUpChannel1.comboScaleMult2.Text = dataRead.channelConfig(chB_idx).scala2Desc
+                PanelSetUpChannel1.nudMaxSwr.Value = dataRead.channelConfig(chB_idx).maxSWR
+                PanelSetUpChannel1.nudScaleMax.Value = dataRead.channelConfig(chB_idx).wScalaMax
+                PanelSetUpChannel1.nudScaleMin.Value = dataRead.channelConfig(chB_idx).wScalaMin
             Catch ex As Exception
                 Log.logMsg(MessageType.Warning, "SET: OffLine use default [channelConfig(1)].")
             End Try
 
             PanelSetUpChannel1.cbOnTop.Checked = reg.registryRead("ChB", "OnTop", False)
-            If (dataRead.channelConfig(1).scalaExp = 512) Then
+            If (dataRead.channelConfig(chB_idx).scalaExp = 512) Then
                 PanelSetUpChannel1.cbExpandBar.Checked = True
             Else
                 PanelSetUpChannel1.cbExpandBar.Checked = False
             End If
 
             PanelSetUpChannel1.comboGui.SelectedIndex = reg.registryRead("ChB", "Meter", 0)
-            PanelSetUpChannel1.comboSwrBridge.SelectedIndex = dataRead.channelConfig(1).bridgeType
+            PanelSetUpChannel1.comboSwrBridge.SelectedIndex = dataRead.channelConfig(chB_idx).bridgeType
             PanelSetUpChannel1.nudPeakDelay.Value = reg.registryRead("ChB", "PeakDelay", 1)
             PanelSetUpChannel1.nudPeakDown.Value = reg.registryRead("ChB", "PeakDown", 5)
 
@@ -312,41 +312,41 @@ Public Class frmSetUp
         'global variables initialized
         reg.registryWrite("ChA", "Name", PanelSetUpChannel0.tbChannelDesc.Text)
         reg.registryWrite("ChA", "OnTop", PanelSetUpChannel0.cbOnTop.Checked)
-        If Me.PanelSetUpChannel0.nudMaxSwr.Value <> dataRead.channelConfig(0).maxSWR Then
-            dataRead.channelConfig(0).maxSWR = PanelSetUpChannel0.nudMaxSwr.Value
-            sendIfOnLineAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, FORMAT_Z5) & Chr(13))
+        If Me.PanelSetUpChannel0.nudMaxSwr.Value <> dataRead.channelConfig(chA_idx).maxSWR Then
+            dataRead.channelConfig(chA_idx).maxSWR = PanelSetUpChannel0.nudMaxSwr.Value
+            sendIfOnLineAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(chA_idx).maxSWR, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
-        If Me.PanelSetUpChannel0.nudScaleMin.Value <> dataRead.channelConfig(0).wScalaMin Then
-            dataRead.channelConfig(0).wScalaMin = PanelSetUpChannel0.nudScaleMin.Value
+        If Me.PanelSetUpChannel0.nudScaleMin.Value <> dataRead.channelConfig(chA_idx).wScalaMin Then
+            dataRead.channelConfig(chA_idx).wScalaMin = PanelSetUpChannel0.nudScaleMin.Value
             ' The scale minimum is sent times ten. For example, 5 becomes "00050".
-            sendIfOnLineAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, FORMAT_Z5) & Chr(13))
+            sendIfOnLineAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(chA_idx).wScalaMin * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
 
-        If Me.PanelSetUpChannel0.nudScaleMax.Value <> dataRead.channelConfig(0).wScalaMax Then
-            dataRead.channelConfig(0).wScalaMax = PanelSetUpChannel0.nudScaleMax.Value
-            sendIfOnLineAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, FORMAT_Z5) & Chr(13))
+        If Me.PanelSetUpChannel0.nudScaleMax.Value <> dataRead.channelConfig(chA_idx).wScalaMax Then
+            dataRead.channelConfig(chA_idx).wScalaMax = PanelSetUpChannel0.nudScaleMax.Value
+            sendIfOnLineAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(chA_idx).wScalaMax * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
 
         If (PanelSetUpChannel0.cbExpandBar.Checked) Then
-            dataRead.channelConfig(0).scalaExp = 512
+            dataRead.channelConfig(chA_idx).scalaExp = 512
         Else
-            dataRead.channelConfig(0).scalaExp = 0
+            dataRead.channelConfig(chA_idx).scalaExp = 0
         End If
 
-        If (PanelSetUpChannel0.comboSwrBridge.SelectedIndex <> dataRead.channelConfig(0).bridgeType) Then
-            dataRead.channelConfig(0).bridgeType = PanelSetUpChannel0.comboSwrBridge.SelectedIndex
+        If (PanelSetUpChannel0.comboSwrBridge.SelectedIndex <> dataRead.channelConfig(chA_idx).bridgeType) Then
+            dataRead.channelConfig(chA_idx).bridgeType = PanelSetUpChannel0.comboSwrBridge.SelectedIndex
             ' The command carries both bridge indices back to back. With ChA 1 and ChB 0 it is
             ' ":4610". Channel B's current value must already be in dataRead.
-            sendIfOnLineAck(CMD_SetBridgeType & dataRead.channelConfig(0).bridgeType & dataRead.channelConfig(1).bridgeType & Chr(13))
-            reg.registryWrite("ChA", "BridgeType", dataRead.channelConfig(0).bridgeType)
+            sendIfOnLineAck(CMD_SetBridgeType & dataRead.channelConfig(chA_idx).bridgeType & dataRead.channelConfig(chB_idx).bridgeType & Chr(13))
+            reg.registryWrite("ChA", "BridgeType", dataRead.channelConfig(chA_idx).bridgeType)
             ReBootRequired = True
         End If
         ' This is sent on every save, whether the box changed or not, so ReBootRequired is always
         ' True from here on.
-        sendIfOnLineAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, FORMAT_Z5) & Chr(13))
+        sendIfOnLineAck(CMD_ScalaExpA & Format(dataRead.channelConfig(chA_idx).scalaExp, FORMAT_Z5) & Chr(13))
         ReBootRequired = True
 
         reg.registryWrite("ChA", "Meter", PanelSetUpChannel0.comboGui.SelectedIndex)
@@ -359,35 +359,35 @@ Public Class frmSetUp
         reg.registryWrite("ChB", "Name", PanelSetUpChannel1.tbChannelDesc.Text)
         reg.registryWrite("ChB", "OnTop", PanelSetUpChannel1.cbOnTop.Checked)
         'Globals updates
-        If (Me.PanelSetUpChannel1.nudMaxSwr.Value <> dataRead.channelConfig(1).maxSWR) Then
-            dataRead.channelConfig(1).maxSWR = PanelSetUpChannel1.nudMaxSwr.Value
-            sendIfOnLineAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, FORMAT_Z5) & Chr(13))
+        If (Me.PanelSetUpChannel1.nudMaxSwr.Value <> dataRead.channelConfig(chB_idx).maxSWR) Then
+            dataRead.channelConfig(chB_idx).maxSWR = PanelSetUpChannel1.nudMaxSwr.Value
+            sendIfOnLineAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(chB_idx).maxSWR, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
-        If Me.PanelSetUpChannel1.nudScaleMin.Value <> dataRead.channelConfig(1).wScalaMin Then
-            dataRead.channelConfig(1).wScalaMin = PanelSetUpChannel1.nudScaleMin.Value
-            sendIfOnLineAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, FORMAT_Z5) & Chr(13))
+        If Me.PanelSetUpChannel1.nudScaleMin.Value <> dataRead.channelConfig(chB_idx).wScalaMin Then
+            dataRead.channelConfig(chB_idx).wScalaMin = PanelSetUpChannel1.nudScaleMin.Value
+            sendIfOnLineAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(chB_idx).wScalaMin * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
-        If Me.PanelSetUpChannel1.nudScaleMax.Value <> dataRead.channelConfig(1).wScalaMax Then
-            dataRead.channelConfig(1).wScalaMax = PanelSetUpChannel1.nudScaleMax.Value
-            sendIfOnLineAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, FORMAT_Z5) & Chr(13))
+        If Me.PanelSetUpChannel1.nudScaleMax.Value <> dataRead.channelConfig(chB_idx).wScalaMax Then
+            dataRead.channelConfig(chB_idx).wScalaMax = PanelSetUpChannel1.nudScaleMax.Value
+            sendIfOnLineAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(chB_idx).wScalaMax * 10, FORMAT_Z5) & Chr(13))
             ReBootRequired = True
         End If
         If PanelSetUpChannel1.cbExpandBar.Checked = True Then
-            dataRead.channelConfig(1).scalaExp = 512
+            dataRead.channelConfig(chB_idx).scalaExp = 512
         Else
-            dataRead.channelConfig(1).scalaExp = 0
+            dataRead.channelConfig(chB_idx).scalaExp = 0
         End If
 
-        If (Me.PanelSetUpChannel1.comboSwrBridge.SelectedIndex <> dataRead.channelConfig(1).bridgeType) Then
-            dataRead.channelConfig(1).bridgeType = PanelSetUpChannel1.comboSwrBridge.SelectedIndex
-            sendIfOnLineAck(CMD_SetBridgeType & dataRead.channelConfig(0).bridgeType & dataRead.channelConfig(1).bridgeType & Chr(13))
-            reg.registryWrite("ChB", "BridgeType", dataRead.channelConfig(1).bridgeType)
+        If (Me.PanelSetUpChannel1.comboSwrBridge.SelectedIndex <> dataRead.channelConfig(chB_idx).bridgeType) Then
+            dataRead.channelConfig(chB_idx).bridgeType = PanelSetUpChannel1.comboSwrBridge.SelectedIndex
+            sendIfOnLineAck(CMD_SetBridgeType & dataRead.channelConfig(chA_idx).bridgeType & dataRead.channelConfig(chB_idx).bridgeType & Chr(13))
+            reg.registryWrite("ChB", "BridgeType", dataRead.channelConfig(chB_idx).bridgeType)
             ReBootRequired = True
         End If
 
-        sendIfOnLineAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, FORMAT_Z5) & Chr(13))
+        sendIfOnLineAck(CMD_ScalaExpB & Format(dataRead.channelConfig(chB_idx).scalaExp, FORMAT_Z5) & Chr(13))
         ReBootRequired = True
 
         reg.registryWrite("ChB", "Meter", PanelSetUpChannel1.comboGui.SelectedIndex)
@@ -396,10 +396,10 @@ Public Class frmSetUp
         reg.registryWrite("ChB", "PeakDown", PanelSetUpChannel1.nudPeakDown.Value)
 
         ' change same both channels
-        If PanelSetUpChannel0.comboScaleMult1.Text <> dataRead.channelConfig(0).scala1Desc Or _
-            PanelSetUpChannel0.comboScaleMult2.Text <> dataRead.channelConfig(0).scala2Desc Or _
-            PanelSetUpChannel1.comboScaleMult1.Text <> dataRead.channelConfig(1).scala1Desc Or _
-            PanelSetUpChannel1.comboScaleMult2.Text <> dataRead.channelConfig(1).scala2Desc Then
+        If PanelSetUpChannel0.comboScaleMult1.Text <> dataRead.channelConfig(chA_idx).scala1Desc Or _
+            PanelSetUpChannel0.comboScaleMult2.Text <> dataRead.channelConfig(chA_idx).scala2Desc Or _
+            PanelSetUpChannel1.comboScaleMult1.Text <> dataRead.channelConfig(chB_idx).scala1Desc Or _
+            PanelSetUpChannel1.comboScaleMult2.Text <> dataRead.channelConfig(chB_idx).scala2Desc Then
             Dim s As String = numeroScala(PanelSetUpChannel0.comboScaleMult1.Text)
             s = s & numeroScala(PanelSetUpChannel0.comboScaleMult2.Text)
             s = s & numeroScala(PanelSetUpChannel1.comboScaleMult1.Text)
@@ -459,37 +459,37 @@ Public Class frmSetUp
         frmConnectSWMx.sendAck(CMD_SetScaleDelay & Format(dataRead.meterConfig.scalaDelay, FORMAT_Z5) & Chr(13))
 
         '
-        dataRead.channelConfig(0).setDefault()
+        dataRead.channelConfig(chA_idx).setDefault()
         '
-        frmConnectSWMx.sendAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(0).maxSWR, FORMAT_Z5) & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(0).wScalaMin * 10, FORMAT_Z5) & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(0).wScalaMax * 10, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetSwrMaxA & Format(dataRead.channelConfig(chA_idx).maxSWR, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMinA & Format(dataRead.channelConfig(chA_idx).wScalaMin * 10, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMaxA & Format(dataRead.channelConfig(chA_idx).wScalaMax * 10, FORMAT_Z5) & Chr(13))
         '
         If PanelSetUpChannel0.cbExpandBar.Checked = True Then
-            dataRead.channelConfig(0).scalaExp = 512
+            dataRead.channelConfig(chA_idx).scalaExp = 512
         Else
-            dataRead.channelConfig(0).scalaExp = 0
+            dataRead.channelConfig(chA_idx).scalaExp = 0
         End If
-        frmConnectSWMx.sendAck(CMD_ScalaExpA & Format(dataRead.channelConfig(0).scalaExp, FORMAT_Z5) & Chr(13)) ' channel A
+        frmConnectSWMx.sendAck(CMD_ScalaExpA & Format(dataRead.channelConfig(chA_idx).scalaExp, FORMAT_Z5) & Chr(13)) ' channel A
         frmConnectSWMx.sendCMD(CMD_SetScaleAdjustA & "00100" & Chr(13)) ' ChA scale adjust
         '
-        dataRead.channelConfig(1).setDefault()
+        dataRead.channelConfig(chB_idx).setDefault()
         ' 
-        frmConnectSWMx.sendAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(1).maxSWR, FORMAT_Z5) & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(1).wScalaMin * 10, FORMAT_Z5) & Chr(13))
-        frmConnectSWMx.sendAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(1).wScalaMax * 10, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetSwrMaxB & Format(dataRead.channelConfig(chB_idx).maxSWR, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMinB & Format(dataRead.channelConfig(chB_idx).wScalaMin * 10, FORMAT_Z5) & Chr(13))
+        frmConnectSWMx.sendAck(CMD_SetScaleMaxB & Format(dataRead.channelConfig(chB_idx).wScalaMax * 10, FORMAT_Z5) & Chr(13))
         '
         If PanelSetUpChannel1.cbExpandBar.Checked = True Then
-            dataRead.channelConfig(1).scalaExp = 512
+            dataRead.channelConfig(chB_idx).scalaExp = 512
         Else
-            dataRead.channelConfig(1).scalaExp = 0
+            dataRead.channelConfig(chB_idx).scalaExp = 0
         End If
-        frmConnectSWMx.sendAck(CMD_ScalaExpB & Format(dataRead.channelConfig(1).scalaExp, FORMAT_Z5) & Chr(13)) ' channel B
+        frmConnectSWMx.sendAck(CMD_ScalaExpB & Format(dataRead.channelConfig(chB_idx).scalaExp, FORMAT_Z5) & Chr(13)) ' channel B
         '
-        Dim rescale As String = dataRead.channelConfig(0).scala1.ToString
-        rescale = rescale & dataRead.channelConfig(0).scala2.ToString
-        rescale = rescale & dataRead.channelConfig(1).scala1.ToString
-        rescale = rescale & dataRead.channelConfig(1).scala2.ToString
+        Dim rescale As String = dataRead.channelConfig(chA_idx).scala1.ToString
+        rescale = rescale & dataRead.channelConfig(chA_idx).scala2.ToString
+        rescale = rescale & dataRead.channelConfig(chB_idx).scala1.ToString
+        rescale = rescale & dataRead.channelConfig(chB_idx).scala2.ToString
         frmConnectSWMx.sendAck(CMD_TxScaleMultiplier & rescale & Chr(13)) ' rescale
 
         ' back to Factory default

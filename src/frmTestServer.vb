@@ -97,13 +97,13 @@ Public Class frmTestServer
     Private Sub tmrSendData_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSendData.Tick
         Dim rd As Byte()
         If cbA.Checked = True Then
-            rd = prepareSwrDataTest(0)
+            rd = prepareSwrDataTest(chA_idx)
             For Each RemoteEPClient As IPEndPoint In RemoteEPClients
                 UdpClient.Send(rd, rd.Length, RemoteEPClient)
             Next
         End If
         If cbB.Checked = True Then
-            rd = prepareSwrDataTest(1)
+            rd = prepareSwrDataTest(chB_idx)
             For Each RemoteEPClient As IPEndPoint In RemoteEPClients
                 UdpClient.Send(rd, rd.Length, RemoteEPClient)
             Next
