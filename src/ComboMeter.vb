@@ -39,8 +39,8 @@ Public Class ComboMeter
     Private Sub addToImageList(ByVal text As String, ByVal img As Image)
         Dim origBitmap As Bitmap = New Bitmap(img)
 
-        ' Calcurate resize rate 
-        Dim resizeRateY As Single = CSng((origBitmap.Width * ImageList1.ImageSize.Height) / origBitmap.Height)
+        ' The width that keeps the picture's proportions at the list's height
+        Dim resizedWidth As Single = CSng((origBitmap.Width * ImageList1.ImageSize.Height) / origBitmap.Height)
 
         ' Create new Bitmap for resized image
         Dim dest As Bitmap = New Bitmap(ImageList1.ImageSize.Width, ImageList1.ImageSize.Height)
@@ -49,7 +49,7 @@ Public Class ComboMeter
         Dim canvas As Graphics = Graphics.FromImage(dest)
 
         ' Draw original bitmap to New Bitmap
-        canvas.DrawImage(origBitmap, (ImageList1.ImageSize.Width - resizeRateY) / 2, 0, resizeRateY + 1, dest.Height + 1)
+        canvas.DrawImage(origBitmap, (ImageList1.ImageSize.Width - resizedWidth) / 2, 0, resizedWidth + 1, dest.Height + 1)
         ImageList1.Images.Add(text, dest)
 
         ' Clean up object

@@ -105,7 +105,7 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
         Dim penWattMax = New Pen(Color.Red, 2)
 
         Dim bm As Bitmap
-        Dim strRedraw, strSwr As String
+        Dim strRev, strSwr As String
 
         Dim space As Integer
 
@@ -124,13 +124,13 @@ Partial Public Class Panel2Meter : Inherits panelBaseClass
 
         ' draw power peak
         If channelData.fattScalaWatt < 1 Then
-            strRedraw = String.Format("{0,3:G}W", Format(channelData.wRevMax, "0.0"))
+            strRev = String.Format("{0,3:G}W", Format(channelData.wRevMax, "0.0"))
         Else
-            strRedraw = String.Format("{0,3:G}W", Format(channelData.wRevMax, "##0"))
+            strRev = String.Format("{0,3:G}W", Format(channelData.wRevMax, "##0"))
         End If
 
         Buffer.Graphics.DrawString(strPwrMax, font2, brush3, 153, 132)
-        Buffer.Graphics.DrawString(strRedraw, font3, brush3, 215, 136)
+        Buffer.Graphics.DrawString(strRev, font3, brush3, 215, 136)
 
         ' check if the Alarm Swr is active
         If channelData.swrAlarm <> 0 Then

@@ -92,8 +92,8 @@ Public Class clientList
                 ' only the first returned address is kept.
                 If Not IsValidIP(ip) Then
                     Try
-                        Dim hotEntry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(ip)
-                        Dim addList() As IPAddress = hotEntry.AddressList
+                        Dim hostEntry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(ip)
+                        Dim addList() As IPAddress = hostEntry.AddressList
                         s = addList(0).ToString
 
                         row.Resolved = s

@@ -27,7 +27,7 @@ Public Class frmConnectSWMx
     '
 
 #Region " Form Init "
-    Private Sub frmConnect_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmConnectSWMx_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources.serialPort
 
         '
@@ -482,7 +482,7 @@ Public Class frmConnectSWMx
     '
     Private Sub btnRetry_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRetry.Click
         Dim cnt As Integer
-        Dim myX As Integer = 5
+        Dim tries As Integer = 5
         '
         'disable buttons to prevent running over itself
         btnRetry.Enabled = False
@@ -492,11 +492,11 @@ Public Class frmConnectSWMx
         ProgressBar1.Value = ProgressBar1.Minimum
         ' With the default range 0..100 and five tries, the step is 20, so the fifth PerformStep
         ' fills the bar.
-        ProgressBar1.Step = CInt((ProgressBar1.Maximum - ProgressBar1.Minimum) / myX)
+        ProgressBar1.Step = CInt((ProgressBar1.Maximum - ProgressBar1.Minimum) / tries)
         ProgressBar1.Visible = True
         '
         'try 5 times
-        For cnt = 1 To myX
+        For cnt = 1 To tries
             Me.btnExit.Enabled = False
             ProgressBar1.PerformStep()
             ' The loop runs on the UI thread, so the form must be repainted explicitly before the
@@ -527,7 +527,7 @@ Public Class frmConnectSWMx
     End Sub
 
     '
-    Private Sub btnContinue_Click1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnContinue.Click
+    Private Sub btnContinue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnContinue.Click
         'continue, but no USB connection, pass OFF-LINE
         'do not close form, just hide it
         ' DialogResult ends ShowDialog: Mono leaves the other forms disabled when a modal form is only hidden.

@@ -97,7 +97,7 @@ Public Class frmFrequency
         End If
     End Sub
 
-    Private Sub lblOnAir_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblFrequency.MouseUp
+    Private Sub lblFrequency_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles lblFrequency.MouseUp
         If e.Button = Windows.Forms.MouseButtons.Left Then
             IsFormBeingDragged = False
         End If

@@ -7,7 +7,6 @@ Public Class frmLog
     Private portList As New ArrayList
     Private CMDtable As Hashtable
     Private frmX, frmY As Integer
-    Private frameW As New DetectFramework
 
     Public Sub New()
 
@@ -60,20 +59,20 @@ Public Class frmLog
 
         Me.lblLogFile.Text = "Logging to: " & "[" & Log.debugLogFileName & "]."
 
-        Dim [of] As String = "LOG: Running on [" & My.Computer.Info.OSFullName
+        Dim runningOn As String = "LOG: Running on [" & My.Computer.Info.OSFullName
 
         ' This reports the bitness of the process, not of the OS.
         If System.IntPtr.Size = 8 Then
-            [of] &= " x64"
+            runningOn &= " x64"
         ElseIf System.IntPtr.Size = 4 Then
-            [of] &= "x32"
+            runningOn &= "x32"
         End If
 
         Log.logTitle("-----")
         Log.logMsg(MessageType.Normal, "===> " & s)
 
         Log.logTitle("System")
-        Log.logMsg(MessageType.Normal, [of] & " v" & My.Computer.Info.OSVersion & "].")
+        Log.logMsg(MessageType.Normal, runningOn & " v" & My.Computer.Info.OSVersion & "].")
         Log.logMsg(MessageType.Normal, "LOG: Stopwacth high resolution [" & Stopwatch.IsHighResolution.ToString & "].")
 
         Log.logMsg(MessageType.Normal, "LOG: " & Me.lblLogFile.Text)
@@ -198,15 +197,15 @@ Public Class frmLog
     ''' </summary>
     Private Function findCMD(newText As String) As String
 
-        Dim str3 As String
+        Dim line As String
         Dim i As Integer
         Dim n As Integer
 
         ' take out the time index
-        str3 = newText.Substring(23)
+        line = newText.Substring(23)
 
         Do
-            n = str3.IndexOf("[", n)
+            n = line.IndexOf("[", n)
 
             If n = -1 Then
                 Exit Do
@@ -217,22 +216,22 @@ Public Class frmLog
             ' "[".
             n += 2
 
-            Dim str2 As String = Mid(str3, n, 3)
+            Dim cmdCode As String = Mid(line, n, 3)
 
-            If Mid(str2, 1, 1) = ":" Then
-                str2 = Mid(str3, n, 3)
+            If Mid(cmdCode, 1, 1) = ":" Then
+                cmdCode = Mid(line, n, 3)
             End If
 
-            If CMDtable.ContainsKey(str2) Then
+            If CMDtable.ContainsKey(cmdCode) Then
                 Try
-                    str3 = newText.Substring(0, n + 22) + CMDtable.Item(str2) + "]"
+                    line = newText.Substring(0, n + 22) + CMDtable.Item(cmdCode) + "]"
                     If newText.Substring(n + 24) = "]." Then
-                        str3 &= "."
+                        line &= "."
                     Else
-                        str3 &= "[" & newText.Substring(n + 22)
+                        line &= "[" & newText.Substring(n + 22)
                     End If
 
-                    Return str3
+                    Return line
 
                 Catch ex As Exception
                     ' Substring errors on short text skip to the next bracket instead of failing
@@ -275,7 +274,7 @@ Public Class frmLog
 
     Private Sub lbHex_DrawItem(sender As Object, e As System.Windows.Forms.DrawItemEventArgs) Handles lbHex.DrawItem
 
-        Dim myBrish As Brush
+        Dim myBrush As Brush
         ' The list's own font (Lucida Console 9), so no font is made for each item.
         Dim myFont As Font = e.Font
 
@@ -288,16 +287,16 @@ Public Class frmLog
 
             ' Coloring the foregound
             If Val(Mid(text, 10, 1)) = MessageType.Warning Then
-                myBrish = Brushes.Blue
+                myBrush = Brushes.Blue
             ElseIf Val(Mid(text, 10, 1)) = MessageType.Error Then
-                myBrish = Brushes.Red
+                myBrush = Brushes.Red
             ElseIf Val(Mid(text, 10, 1)) = MessageType.Title Then
-                myBrish = Brushes.Green
+                myBrush = Brushes.Green
             Else
-                myBrish = Brushes.Black
+                myBrush = Brushes.Black
             End If
 
-            e.Graphics.DrawString(text, myFont, myBrish, e.Bounds.X, e.Bounds.Y)
+            e.Graphics.DrawString(text, myFont, myBrush, e.Bounds.X, e.Bounds.Y)
         End If
 
     End Sub

@@ -606,7 +606,7 @@ Public Class frmMain
     End Sub
     Private Sub initUDP()
         Dim UDPport As Int32
-        Dim IpList As RowIP
+        Dim row As RowIP
 
         Log.logTitle("Init UDP Server")
         If Not Me.flagNet Then
@@ -646,22 +646,22 @@ Public Class frmMain
         Me.RemoteEPClients = New List(Of IPEndPoint)
         ' One UdpClient is kept for the form's lifetime and is closed only in FormClosing.
         If Me.UdpClient Is Nothing Then Me.UdpClient = New UdpClient()
-        For Each IpList In clientIpList.IPlist
+        For Each row In clientIpList.IPlist
             ' Entries with no resolved address are skipped, and entries whose address fails to
             ' parse are logged and skipped. Neither stops the loop.
-            If IpList.Resolved <> "" Then
+            If row.Resolved <> "" Then
                 Try
-                    Me.RemoteEPClients.Add(New IPEndPoint(IPAddress.Parse(IpList.Resolved), IpList.Port))
+                    Me.RemoteEPClients.Add(New IPEndPoint(IPAddress.Parse(row.Resolved), row.Port))
 
                     logMsg(LogMsgINFO, "SWR: Add to sending list [" & _
-                           IpList.Name & "][" & _
-                           IpList.Resolved & ":" & _
-                           IpList.Port & "].")
+                           row.Name & "][" & _
+                           row.Resolved & ":" & _
+                           row.Port & "].")
 
                 Catch ex As Exception
                     logMsg(LogMsgWARNING, "SWR: error [" & _
-                           IpList.IP & "][" & _
-                           IpList.Name & "] [" & _
+                           row.IP & "][" & _
+                           row.Name & "] [" & _
                            ex.Message & "].")
 
                 End Try

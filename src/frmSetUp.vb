@@ -545,7 +545,7 @@ Public Class frmSetUp
         End With
     End Sub
 
-    Private Sub btnDataLogPath_Click1(sender As System.Object, e As System.EventArgs) Handles btnDataLogPath.Click
+    Private Sub btnDataLogPath_Click(sender As System.Object, e As System.EventArgs) Handles btnDataLogPath.Click
         With FolderBrowserDialog1
             .RootFolder = System.Environment.SpecialFolder.Desktop
             .SelectedPath = txtDataLogPath.Text    'default dei dati
@@ -642,7 +642,7 @@ Public Class frmSetUp
         frmMain.runNet = mystate   'restart net server if requsted
     End Sub
 
-    Private Sub btnUpdateSWM4_Click(sender As System.Object, e As System.EventArgs) Handles btnUpdateSWMx.Click
+    Private Sub btnUpdateSWMx_Click(sender As System.Object, e As System.EventArgs) Handles btnUpdateSWMx.Click
         ' Writing the counter needs the unit online. Offline, the click is ignored.
         If (Not frmConnectSWMx.status = C_StatusOnline) Then
             Exit Sub
