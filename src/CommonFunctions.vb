@@ -96,8 +96,7 @@ Module CommonFunctions
     End Function
 
     Public Function getIniDir() As String
-        Dim IniDir As String = "C:"
-        IniDir = Application.StartupPath
+        Dim IniDir As String = Application.StartupPath
         ' Strips a build output suffix so that a run from the build folder finds files in the
         ' project folder. For example, X\bin\Debug becomes X.
         If IniDir.EndsWith("\bin") Then IniDir = IniDir.Substring(0, IniDir.Length - 4)

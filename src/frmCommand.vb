@@ -18,11 +18,11 @@ Public Class frmCommand
 
         'limit mode buttons in TFT mode
         If TFT_mode Then
-            btnAuto.Enabled = 0
-            btnScale.Enabled = 0
-            rbScaleAauto.Enabled = 0
-            rbScaleBAuto.Enabled = 0
-            grbLCD.Enabled = 0
+            btnAuto.Enabled = False
+            btnScale.Enabled = False
+            rbScaleAauto.Enabled = False
+            rbScaleBAuto.Enabled = False
+            grbLCD.Enabled = False
         End If
 
         Select Case unitType

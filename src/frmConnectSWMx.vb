@@ -134,7 +134,6 @@ Public Class frmConnectSWMx
                 Return False
             End If
         Catch ex As Exception
-            myStatus = C_StatusOffline
             Log.logMsg(MessageType.Normal, "CON: testHid exception [" & ex.Message & "].")
             myStatus = C_StatusOffline
             Return False

@@ -144,7 +144,6 @@ Public Class frmMain
             ' form by (5,2).
             Dim dist = (e.Location - Me.MousePos)
             Me.Location += dist
-            dist = New Point()
         End If
     End Sub
     Private Sub frmMain_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
@@ -936,11 +935,8 @@ Public Class frmMain
                             ' When online, a device change only checks that the unit's VID and PID
                             ' are still present. A failed check disables the buttons but leaves
                             ' the status to frmConnectSWMx.
-                            Dim result As Boolean
-
                             Call logMsg(LogMsgINFO, "MAIN: USB device detected, verify VID & PID")
-                            result = frmConnectSWMx.testPID()
-                            If result = False Then
+                            If Not frmConnectSWMx.testPID() Then
                                 Call setOnLineButton(False)
                                 Call logMsg(LogMsgWARNING, "MAIN: connection lost (2).")
                             End If

@@ -56,7 +56,6 @@ Public Class frmOnAir
             tmpLoc.X = Me.Location.X + (e.X - MouseDownX)
             tmpLoc.Y = Me.Location.Y + (e.Y - MouseDownY)
             Me.Location = tmpLoc
-            tmpLoc = Nothing
         End If
     End Sub
 
@@ -99,7 +98,6 @@ Public Class frmOnAir
             tmpLoc.X = Me.Location.X + (e.X - MouseDownX)
             tmpLoc.Y = Me.Location.Y + (e.Y - MouseDownY)
             Me.Location = tmpLoc
-            tmpLoc = Nothing
         End If
     End Sub
 

@@ -59,7 +59,6 @@ Public Class frmSetUp
                     End Try
 
                     '// 42 = R, rx4bytes long integer
-                    rxData = New Byte(64) {}
                     rxData = frmConnectSWMx.sendAndReceiveBuffer(CMD_GetFreqOffset, 5)
                     Try
                         ' Bytes 1 to 4 of the reply are read as an Int32. The control accepts
@@ -71,7 +70,6 @@ Public Class frmSetUp
                     End Try
 
                     '// 45R,  2 bytes
-                    rxData = New Byte(64) {}
                     rxData = frmConnectSWMx.sendAndReceiveBuffer(CMD_GetScaleAdjustA & Chr(13), 3)
                     Try
                         nudChAScaleAdjust.Value = BitConverter.ToInt16(rxData, 1)
@@ -531,7 +529,6 @@ Public Class frmSetUp
         ' DialogResult ends ShowDialog: under Mono disposing a modal form leaves the other forms disabled.
         Me.DialogResult = DialogResult.Cancel
         Me.Dispose()
-        Exit Sub
     End Sub
 
     Private Sub btnDebugLogPath_Click(sender As System.Object, e As System.EventArgs) Handles btnDebugLogPath.Click
@@ -626,7 +623,6 @@ Public Class frmSetUp
                 Log.logMsg(MessageType.Normal, "SET: Alarm pgm to run ERROR " & ex.Message)
             End Try
         End If
-        Exit Sub
     End Sub
 
     Private Sub btnTestCom_Click(sender As System.Object, e As System.EventArgs) Handles btnTestCom.Click

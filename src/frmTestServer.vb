@@ -42,7 +42,7 @@ Public Class frmTestServer
                 Try
                     RemoteEPClients.Add(New IPEndPoint(IPAddress.Parse(row.Resolved), CInt(row.Port)))
                     logMsg(MessageType.Normal, "SWR: Add to sending list [" & row.Name & "][" & row.Resolved & ":" & row.Port & "].")
-                    lbIP.Items.Add(CStr(row.Resolved & ":" & row.Port))
+                    lbIP.Items.Add(row.Resolved & ":" & row.Port)
                 Catch ex As Exception
                     logMsg(MessageType.Error, "SWR: error [" & row.IP & "][" & row.Name & "] [" & ex.Message & "].")
                 End Try
