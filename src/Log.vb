@@ -4,11 +4,6 @@ Module Log
 
     Public lockFile As New Object
 
-    Public Const LogMsgINFO As Integer = MessageType.Normal
-    Public Const LogMsgWARNING As Integer = MessageType.Warning
-    Public Const LogMsgERROR As Integer = MessageType.Error
-    Public Const LogMsgOK As Integer = MessageType.Normal
-
     Public Event logMsgEvt(ByVal msg As String, ByVal messageType As Integer)
 
     ''' <summary>

@@ -32,7 +32,7 @@ Public Class frmMain
         Log.logTitle("Start closing program")
 
         If (frmConnectSWMx.status = C_StatusOnline) And (registryRead("Main", "ExitAndSwitchOff", False)) Then
-            logMsg(LogMsgINFO, "SWR: Switch OFF SWMx unit.")
+            logMsg(MessageType.Normal, "SWR: Switch OFF SWMx unit.")
             frmConnectSWMx.sendCMD(CMD_LCD_OFF)
         End If
         ' Offline there is no polling to stop, and no unit to release.
@@ -48,7 +48,7 @@ Public Class frmMain
             Call registryWrite("Main", "SwrMeterPosX", Me.Location.X)
             Call registryWrite("Main", "SwrMeterPosY", Me.Location.Y)
         End If
-        logMsg(LogMsgINFO, "SWR: SwrMeter program exit.")
+        logMsg(MessageType.Normal, "SWR: SwrMeter program exit.")
 
         If Log.flagDebug Then
             Log.logTitle("Closing debug mode")
@@ -167,7 +167,7 @@ Public Class frmMain
         ' window is visible.
         If frmChA.WindowState = FormWindowState.Minimized And frmChB.WindowState = FormWindowState.Minimized Then
             Me.WindowState = FormWindowState.Normal
-            logMsg(LogMsgINFO, "SWR: forced frmMain.WindowState to Normal.")
+            logMsg(MessageType.Normal, "SWR: forced frmMain.WindowState to Normal.")
         End If
 
         Me.flagNet = registryRead("Net", "EnableUDPSend", False)
@@ -199,7 +199,7 @@ Public Class frmMain
         frmChB.panelChB.meterData = myData
         frmOnAir.OnAir(False)
 
-        Call logMsg(LogMsgWARNING, "SWR: SWMx unit NOT CONNECTED.")
+        Call logMsg(MessageType.Warning, "SWR: SWMx unit NOT CONNECTED.")
     End Sub
     Private Sub updateDataChannel(ByVal sender As Object, ByVal bufferRX() As Byte)
         Dim chA As data.chData
@@ -220,7 +220,7 @@ Public Class frmMain
             Call sendSwrData(chA_idx, chA)
 
         Catch ex As Exception
-            logMsg(LogMsgERROR, "SWR: ERROR data chA [" & ex.Message & "].")
+            logMsg(MessageType.Error, "SWR: ERROR data chA [" & ex.Message & "].")
         End Try
         Try
             chB = dataRead.readMeter(bufferRX, chB_idx)
@@ -228,7 +228,7 @@ Public Class frmMain
             Call sendSwrData(chB_idx, chB)
 
         Catch ex As Exception
-            logMsg(LogMsgERROR, "SWR: ERROR data chB [" & ex.Message & "].")
+            logMsg(MessageType.Error, "SWR: ERROR data chB [" & ex.Message & "].")
         End Try
 
         ' The value is read back from the panel, so the on-air test uses the last good reading
@@ -289,12 +289,12 @@ Public Class frmMain
     End Function
     Public Sub connect()
         Log.logTitle("Start Connection")
-        Call logMsg(LogMsgINFO, "SWR: SWMx unit starting connection.")
+        Call logMsg(MessageType.Normal, "SWR: SWMx unit starting connection.")
 
         frmConnectSWMx.ShowDialog()
 
         If frmConnectSWMx.status = C_StatusOnline Then
-            Call logMsg(LogMsgINFO, "SWR: SWMx unit CONNECTED.")
+            Call logMsg(MessageType.Normal, "SWR: SWMx unit CONNECTED.")
             Call setOnLineButton(True)
             If Me.flagDataLog Then
                 Call setOnLineLed(C_StatusCollecting)
@@ -304,20 +304,20 @@ Public Class frmMain
         Else
             Call setOnLineButton(False)
             Call setOnLineLed(C_StatusOffline)
-            Call logMsg(LogMsgWARNING, "SWR: SWMx unit NOT CONNECTED.")
+            Call logMsg(MessageType.Warning, "SWR: SWMx unit NOT CONNECTED.")
         End If
         Log.logTitle("Start Connection executed")
     End Sub
     Private Sub disconnect()
         Log.logTitle("Stop Connection")
-        Call logMsg(LogMsgINFO, "SWR: SWMx unit closing connection.")
+        Call logMsg(MessageType.Normal, "SWR: SWMx unit closing connection.")
 
         frmConnectSWMx.stopContinuosRxData()
         frmConnectSWMx.stopConnection()
         Call setOnLineButton(False)
         Call setOnLineLed(C_StatusOffline)
 
-        Call logMsg(LogMsgINFO, "SWR: SWMx unit connection CLOSED.")
+        Call logMsg(MessageType.Normal, "SWR: SWMx unit connection CLOSED.")
         versionFW = "--.--"
         Log.logTitle("Stop Connection executed")
     End Sub
@@ -332,7 +332,7 @@ Public Class frmMain
         Call dataRead.readLocalConfig()
 
         If frmConnectSWMx.status = C_StatusOnline Then
-            Call logMsg(LogMsgOK, "SWR: SWMx unit read parameters.")
+            Call logMsg(MessageType.Normal, "SWR: SWMx unit read parameters.")
             ' Streaming receive is halted before the request/response exchanges below. It is not
             ' restarted here; callers call startContinuosRxData afterwards.
             frmConnectSWMx.stopContinuosRxData()
@@ -341,7 +341,7 @@ Public Class frmMain
             If bufString <> "" Then
                 dataRead.readBridgeConfig(bufString)
             Else
-                Call logMsg(LogMsgERROR, "SWR: SWMx unit ERROR reading configuration.")
+                Call logMsg(MessageType.Error, "SWR: SWMx unit ERROR reading configuration.")
             End If
 
             bufString = frmConnectSWMx.sendAndReceive(CMD_GET_CONFIG)
@@ -354,7 +354,7 @@ Public Class frmMain
                 TFT_mode = Mid(bufString, 2, 1)
                 On Error GoTo 0
             Else
-                Call logMsg(LogMsgERROR, "SWR: SWMx configuration ERROR default to TFT.")
+                Call logMsg(MessageType.Error, "SWR: SWMx configuration ERROR default to TFT.")
                 TFT_mode = True
             End If
 
@@ -362,7 +362,7 @@ Public Class frmMain
             If bufString <> "" Then
                 Call dataRead.readScaleMultiplier(bufString)
             Else
-                Call logMsg(LogMsgERROR, "SWR: SWMx unit ERROR reading scale multiplier.")
+                Call logMsg(MessageType.Error, "SWR: SWMx unit ERROR reading scale multiplier.")
             End If
 
             If unitType = T_TYPE_AM Then
@@ -370,7 +370,7 @@ Public Class frmMain
                 Call dataRead.readBridgeType(bufString)
             End If
         Else
-            Call logMsg(LogMsgWARNING, "SWR: SWMx unit not connected, use DEFAULT values.")
+            Call logMsg(MessageType.Warning, "SWR: SWMx unit not connected, use DEFAULT values.")
         End If
 
         frmChA.Show()
@@ -390,7 +390,7 @@ Public Class frmMain
             Me.btnSwrAlarm.Visible = False
         End If
 
-        Call logMsg(LogMsgINFO, "SWR: alarm mode [" & Me.swrAlarmMode.ToString & "], delay [" & Me.tmrSwrAlarm.Interval.ToString & "].")
+        Call logMsg(MessageType.Normal, "SWR: alarm mode [" & Me.swrAlarmMode.ToString & "], delay [" & Me.tmrSwrAlarm.Interval.ToString & "].")
     End Sub
     Private Sub saveStatus()
         frmChA.saveChA()
@@ -486,12 +486,12 @@ Public Class frmMain
             End If
 
         Catch ex As Exception
-            logMsg(LogMsgERROR, "SWR: ERROR(0) opening/creating DataLog [" & ex.Message & "].")
+            logMsg(MessageType.Error, "SWR: ERROR(0) opening/creating DataLog [" & ex.Message & "].")
 
             Call stopDataLog()
             Exit Sub
         End Try
-        Call logMsg(LogMsgINFO, pathName & Me.dataLogFileName & "].")
+        Call logMsg(MessageType.Normal, pathName & Me.dataLogFileName & "].")
 
         ' The header is written on every start, so an appended file gets one header line per
         ' logging session.
@@ -512,7 +512,7 @@ Public Class frmMain
 
         Me.tsmLog.Checked = True
 
-        Call logMsg(LogMsgINFO, "SWR: Start collecting DataLog.")
+        Call logMsg(MessageType.Normal, "SWR: Start collecting DataLog.")
     End Sub
     Private Sub writeDataLog()
         Dim pwrTot As Single = 0
@@ -542,7 +542,7 @@ Public Class frmMain
                 stream.Close()
 
             Catch ex As Exception
-                logMsg(LogMsgERROR, "SWR: ERROR(2) writing DataLog file [" & ex.Message & "].")
+                logMsg(MessageType.Error, "SWR: ERROR(2) writing DataLog file [" & ex.Message & "].")
             End Try
         End SyncLock
         ' A row that could not be written is lost, and logging goes on at the next tick.
@@ -564,7 +564,7 @@ Public Class frmMain
             stream.Write(data.wRevMax)
 
         Catch ex As Exception
-            logMsg(LogMsgERROR, "SWR: ERROR(1) writing DataLog file [" & ex.Message & "].")
+            logMsg(MessageType.Error, "SWR: ERROR(1) writing DataLog file [" & ex.Message & "].")
 
         End Try
     End Sub
@@ -575,7 +575,7 @@ Public Class frmMain
         Call setOnLineLed(C_StatusOnline)
         Me.tsmLog.Checked = False
 
-        Call logMsg(LogMsgINFO, "SWR: Stop collecting DataLog.")
+        Call logMsg(MessageType.Normal, "SWR: Stop collecting DataLog.")
         Log.logTitle("Stop DataLog mode")
     End Sub
     Private Sub enableSwrAlarm()
@@ -609,7 +609,7 @@ Public Class frmMain
 
         Log.logTitle("Init UDP Server")
         If Not Me.flagNet Then
-            logMsg(LogMsgINFO, "SWR: UDP server NOT running.")
+            logMsg(MessageType.Normal, "SWR: UDP server NOT running.")
             Log.logTitle("Init UDP Server exit")
 
             Me.tssStatusNet.Text = ""
@@ -620,7 +620,7 @@ Public Class frmMain
 
         If My.Computer.Network.IsAvailable = False Then
             MsgBox("Network connection not found", MsgBoxStyle.Critical, "SWR Meter - Client")
-            logMsg(LogMsgINFO, "SWR: Network connection NOT found.")
+            logMsg(MessageType.Normal, "SWR: Network connection NOT found.")
 
             Me.tssStatusNet.Text = "NO net"
             Me.flagNet = False
@@ -641,7 +641,7 @@ Public Class frmMain
             clientIpList.refreshIpStatus(UDPport.ToString)
         End If
 
-        logMsg(LogMsgINFO, "SWR: create sending list.")
+        logMsg(MessageType.Normal, "SWR: create sending list.")
         Me.RemoteEPClients = New List(Of IPEndPoint)
         ' One UdpClient is kept for the form's lifetime and is closed only in FormClosing.
         If Me.UdpClient Is Nothing Then Me.UdpClient = New UdpClient()
@@ -652,13 +652,13 @@ Public Class frmMain
                 Try
                     Me.RemoteEPClients.Add(New IPEndPoint(IPAddress.Parse(row.Resolved), row.Port))
 
-                    logMsg(LogMsgINFO, "SWR: Add to sending list [" & _
+                    logMsg(MessageType.Normal, "SWR: Add to sending list [" & _
                            row.Name & "][" & _
                            row.Resolved & ":" & _
                            row.Port & "].")
 
                 Catch ex As Exception
-                    logMsg(LogMsgWARNING, "SWR: error [" & _
+                    logMsg(MessageType.Warning, "SWR: error [" & _
                            row.IP & "][" & _
                            row.Name & "] [" & _
                            ex.Message & "].")
@@ -676,12 +676,12 @@ Public Class frmMain
 
             Call registryWrite("Net", "EnableUDPSend", False)
             Me.flagNet = False
-            logMsg(LogMsgINFO, "SWR: UDP server disabled.")
+            logMsg(MessageType.Normal, "SWR: UDP server disabled.")
         End If
         Me.tsmRunNet.Checked = Me.flagNet
 
         Call setOnLineLed(frmConnectSWMx.status)
-        logMsg(LogMsgINFO, "SWR: running UDP server [" & Me.flagNet.ToString & "].")
+        logMsg(MessageType.Normal, "SWR: running UDP server [" & Me.flagNet.ToString & "].")
         Log.logTitle("Init UDP Server completed")
 
         Cursor = Cursors.Default
@@ -770,12 +770,12 @@ Public Class frmMain
             Me.btnSwrAlarm.Text = "Disable SWR Alarm"
             Me.swrAlarmMode = registryRead("Main", "SwrAlarmMode", 0)
             Call enableSwrAlarm()
-            logMsg(LogMsgINFO, "SWR: alarm enabled.")
+            logMsg(MessageType.Normal, "SWR: alarm enabled.")
         Else
             Me.btnSwrAlarm.Text = "Enable SWR Alarm"
             Me.swrAlarmMode = C_AlarmOFF
             Me.tmrSwrAlarm.Enabled = False
-            logMsg(LogMsgINFO, "SWR: alarm disabled.")
+            logMsg(MessageType.Normal, "SWR: alarm disabled.")
         End If
     End Sub
     Private Sub tsmSetUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmSetUp.Click
@@ -813,14 +813,14 @@ Public Class frmMain
         Else
             Me.tssStatusNet.Text = ""
         End If
-        logMsg(LogMsgINFO, "SWR: running UDP server [" & Me.flagNet.ToString & "].")
+        logMsg(MessageType.Normal, "SWR: running UDP server [" & Me.flagNet.ToString & "].")
     End Sub
     Private Sub tsmClientList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsmClientList.Click
         ' Sending is paused while the list is edited, then restored from the menu check and
         ' rebuilt by initUDP.
         Me.flagNet = False
         Me.tssStatusNet.Text = ""
-        logMsg(LogMsgINFO, "SWR: running UDP server [" & Me.flagNet.ToString & "].")
+        logMsg(MessageType.Normal, "SWR: running UDP server [" & Me.flagNet.ToString & "].")
 
         frmClientList.ShowDialog()
         Me.flagNet = tsmRunNet.Checked
@@ -842,55 +842,55 @@ Public Class frmMain
         ' the alarm off, whatever the mode.
         Me.swrAlarmCounter += 1
         If (Me.swrAlarmCounter > 10) Then
-            logMsg(LogMsgINFO, "SWR: alarm disabled, counter overflow [" & Me.swrAlarmCounter.ToString & "].")
+            logMsg(MessageType.Normal, "SWR: alarm disabled, counter overflow [" & Me.swrAlarmCounter.ToString & "].")
 
             Me.swrAlarmMode = C_AlarmOFF
             Me.swrAlarmCounter = 0
             Me.btnSwrAlarm.Text = "Enable SWR Alarm"
         End If
 
-        logMsg(LogMsgINFO, "SWR: Alarm engaged, mode[" & Me.swrAlarmMode.ToString & "].")
+        logMsg(MessageType.Normal, "SWR: Alarm engaged, mode[" & Me.swrAlarmMode.ToString & "].")
         ' Modes 1 and 3 act once and then switch the alarm off. Modes 2 and 4 act and keep it
         ' armed. Mode 0 is C_AlarmOFF. A mode switched off here takes effect on the next data
         ' frame, which then stops the timer.
         Select Case Me.swrAlarmMode
             Case C_AlarmOFF
-                logMsg(LogMsgINFO, "SWR: alarm disabled.")
+                logMsg(MessageType.Normal, "SWR: alarm disabled.")
 
             Case 1
                 Me.swrAlarmMode = C_AlarmOFF
                 MsgBox("SWR ALARM has been engaged (alarm will be disabled).", MsgBoxStyle.Exclamation, "SWR Alarm Engaged")
                 Me.btnSwrAlarm.Text = "Enable SWR Alarm"
-                logMsg(LogMsgINFO, "SWR: alarm disabled.")
+                logMsg(MessageType.Normal, "SWR: alarm disabled.")
 
             Case 2
                 MsgBox("SWR ALARM has been engaged [" & Me.swrAlarmCounter.ToString & "]." & Chr(13) & _
                        "Alarm will be restarted.", MsgBoxStyle.Exclamation, "SWR Alarm Engaged")
-                logMsg(LogMsgINFO, "SWR: alarm enabled.")
+                logMsg(MessageType.Normal, "SWR: alarm enabled.")
                 Call enableSwrAlarm()
 
             Case 3
                 Me.swrAlarmMode = C_AlarmOFF
                 Me.btnSwrAlarm.Text = "Enable SWR Alarm"
 
-                logMsg(LogMsgINFO, "SWR: disable alarm & execute: [" & swrAlarmPgm & "].")
+                logMsg(MessageType.Normal, "SWR: disable alarm & execute: [" & swrAlarmPgm & "].")
                 Try
                     ' Process.Start opens a non-executable path through its file association, so
                     ' the default .wav file plays in the registered player.
                     Process.Start(swrAlarmPgm)
 
                 Catch ex As Exception
-                    logMsg(LogMsgINFO, "SWR: execute ERROR [" & ex.Message & "].")
+                    logMsg(MessageType.Normal, "SWR: execute ERROR [" & ex.Message & "].")
 
                 End Try
 
             Case 4
-                logMsg(LogMsgINFO, "SWR: enable alarm again & execute [" & swrAlarmPgm & "].")
+                logMsg(MessageType.Normal, "SWR: enable alarm again & execute [" & swrAlarmPgm & "].")
                 Try
                     Process.Start(swrAlarmPgm)
 
                 Catch ex As Exception
-                    logMsg(LogMsgINFO, "SWR: execute ERROR [" & ex.Message & "].")
+                    logMsg(MessageType.Normal, "SWR: execute ERROR [" & ex.Message & "].")
 
                 End Try
                 Call enableSwrAlarm()
@@ -915,10 +915,10 @@ Public Class frmMain
                         ' it repeats the startup sequence: read the configuration first, then
                         ' restart streaming, because readStatus leaves streaming stopped.
                         If frmConnectSWMx.status = C_StatusOffline Then
-                            Call logMsg(LogMsgINFO, "MAIN: SWMx unit board searching...")
+                            Call logMsg(MessageType.Normal, "MAIN: SWMx unit board searching...")
                             frmConnectSWMx.tryToConnect()
                             If frmConnectSWMx.status = C_StatusOnline Then
-                                Call logMsg(LogMsgINFO, "MAIN: restore connection.")
+                                Call logMsg(MessageType.Normal, "MAIN: restore connection.")
 
                                 Call readStatus()
                                 Call setOnLineButton(True)
@@ -929,16 +929,16 @@ Public Class frmMain
                                 Call Log.logTitle("Restore Connection executed")
                             Else
                                 Call setOnLineButton(False)
-                                Call logMsg(LogMsgWARNING, "MAIN: connection lost (1).")
+                                Call logMsg(MessageType.Warning, "MAIN: connection lost (1).")
                             End If
                         ElseIf frmConnectSWMx.status = C_StatusOnline Then
                             ' When online, a device change only checks that the unit's VID and PID
                             ' are still present. A failed check disables the buttons but leaves
                             ' the status to frmConnectSWMx.
-                            Call logMsg(LogMsgINFO, "MAIN: USB device detected, verify VID & PID")
+                            Call logMsg(MessageType.Normal, "MAIN: USB device detected, verify VID & PID")
                             If Not frmConnectSWMx.testPID() Then
                                 Call setOnLineButton(False)
-                                Call logMsg(LogMsgWARNING, "MAIN: connection lost (2).")
+                                Call logMsg(MessageType.Warning, "MAIN: connection lost (2).")
                             End If
                         End If
 
