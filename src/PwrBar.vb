@@ -48,7 +48,7 @@ Public Class PwrBar
         Dim stringFont As Font
         Dim stringLocation As Point
         Dim i As Integer
-        Dim step2 As Single
+        Dim pixelsPerUnit As Single
         Dim width As Single
 
         ' Assigned directly, bypassing the property setters, so negatives are not clamped to 0
@@ -58,8 +58,8 @@ Public Class PwrBar
 
         ' Pixels per unit of power. For example, a 300 px wide area on a 0..100 scale gives 3 px
         ' per watt. Only a zero width gives 0, which is replaced by 1.
-        step2 = CSng((usableRect.Width) / (_Maximun - _Minimun))
-        If step2 = 0 Then step2 = 1
+        pixelsPerUnit = CSng((usableRect.Width) / (_Maximun - _Minimun))
+        If pixelsPerUnit = 0 Then pixelsPerUnit = 1
 
         stringFont = New Font("Arial", 8, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
 
@@ -70,23 +70,23 @@ Public Class PwrBar
         ' StepScaleText must be positive, because a step of 0 never advances. Scale_100 gives
         ' labels 0, 25, 50, 75 and 100.
         For i = _Minimun To _Maximun Step _StepScaleText
-            g.DrawString((i).ToString, stringFont, Brushes.Black, stringLocation.X + step2 * (i - _Minimun), stringLocation.Y)
+            g.DrawString((i).ToString, stringFont, Brushes.Black, stringLocation.X + pixelsPerUnit * (i - _Minimun), stringLocation.Y)
         Next
 
         'geometro l'effetto tacca
-        width = _StepScale * step2 * 0.6
+        width = _StepScale * pixelsPerUnit * 0.6
 
         ' Each notch is 60% of the step spacing. With StepScale 5 and 3 px per unit, that is 15 px
         ' spacing and 9 px notches. A Value of 47 draws notches at 0 to 45, because the last
         ' partial step is dropped.
         With usableRect
             For i = _Minimun To _Value Step _StepScale
-                g.FillRectangle(barBrush, (.X + step2 * (i - _Minimun)), .Y, width, .Height - 20)
+                g.FillRectangle(barBrush, (.X + pixelsPerUnit * (i - _Minimun)), .Y, width, .Height - 20)
             Next i
         End With
 
         'mostro il massimo di potenza raggiunto sulla barra
-        g.DrawRectangle(Pens.Red, usableRect.X + step2 * (_ValueMax - _Minimun), usableRect.Y, width, usableRect.Height - 20)
+        g.DrawRectangle(Pens.Red, usableRect.X + pixelsPerUnit * (_ValueMax - _Minimun), usableRect.Y, width, usableRect.Height - 20)
         stringFont.Dispose()
 
     End Sub
