@@ -503,8 +503,8 @@ Public Class frmConnectSWMx
             Me.Refresh()
             '
             tryToConnect()
-            ' Status becomes C_StatusOnline only through setOnLine, after testHid and testFwVersion both
-            ' succeed.
+            ' Status becomes C_StatusOnline only through setOnLine, after testHid and testFwVersion
+            ' both succeed.
             If status = C_StatusOnline Then
                 'found new board, save it and leave
                 Exit For
